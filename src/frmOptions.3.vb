@@ -1,0 +1,93 @@
+Imports RenleTro.Data
+Imports RenleTro.Utilities
+Imports RenleTro.Windows.Forms
+Imports Holders
+
+Partial Public Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Private Sub LoadPrinters()
+        Dim oPrinters() As String
+        oPrinters = GetAvailablePrinters()
+        Me.PrinterComboBox.Items.Clear()
+        ' Array.Sort throws if GetAvailablePrinters returns Nothing.
+        Array.Sort(oPrinters, New PrinterNameComparer)
+        Dim sP As String
+        For Each sP In oPrinters
+            Me.PrinterComboBox.Items.Add(sP)
+        Next
+    End Sub
+    Private Sub BtnChangePasswordClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Only a trimmed match with the stored admin password lets the change go ahead; otherwise
+        ' a message is shown and nothing is stored.
+        If Trim(Me.ContactTextBox.Text) = My.Settings.AdminPassword Then
+            ' The new entry and its confirmation must match exactly, untrimmed, but the stored
+            ' value is trimmed.
+            If Me.MarginTextBox.Text = Me.PrinterNameConfirmTextBox.Text Then
+                My.Settings.AdminPassword = Trim(Me.MarginTextBox.Text)
+                ' Saved at once, so the new password stays even if the dialog is then cancelled.
+                My.Settings.Save()
+                ' Clearing the three fields means a further change needs the current password
+                ' typed again.
+                Me.ContactTextBox.Text = Nothing
+                Me.MarginTextBox.Text = Nothing
+                Me.PrinterNameConfirmTextBox.Text = Nothing
+            Else
+                Dim result As DialogResult = MessageBox.Show(ResourceStrings.ReadString(11624), ResourceStrings.ReadString(4669), CType(ResourceBlob.ReadInt(9136), MessageBoxButtons), CType(ResourceBlob.ReadInt(9140), MessageBoxIcon), CType(ResourceBlob.ReadInt(9144), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(9148), MessageBoxOptions))
+            End If
+        Else
+            MessageBox.Show(ResourceStrings.ReadString(4634), ResourceStrings.ReadString(4669), CType(ResourceBlob.ReadInt(9152), MessageBoxButtons), CType(ResourceBlob.ReadInt(9156), MessageBoxIcon), CType(ResourceBlob.ReadInt(9160), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(9164), MessageBoxOptions))
+        End If
+    End Sub
+    Private Sub BtnTestClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' Disabled while TryConnect runs so a second click cannot start another test; if
+        ' TryConnect throws, the button stays disabled.
+        Me.TestButton.Enabled = False
+        Me.TryConnect(Me.HostAddressTextBox.Text.Trim())
+        Me.TestButton.Enabled = True
+    End Sub
+    Private Sub BtnOkClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        ' When validation fails, DialogResult stays unset and the dialog remains open for
+        ' correction.
+        If ValidateInputs() Then
+            SaveSettings()
+            Me.DialogResult = DialogResult.OK
+        End If
+    End Sub
+    Private Sub BtnCancelClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        Me.DialogResult = DialogResult.Cancel
+    End Sub
+
+    Public Sub mValidator_MovingFocusToControl(ByVal Ctrl As System.Windows.Forms.Control)
+        ' TryCast gives Nothing when the control does not sit directly on a TabPage, and ShowTab
+        ' then receives Nothing.
+        ShowTab(TryCast(Ctrl.Parent, TabPage), Nothing)
+    End Sub
+    Private Sub OpenBoundObjects()
+        _formValidator.SetBinding(HostTextBox2, My.Settings.Host)
+        Me.FileExtensionTextBox.Text = My.Settings.FileExtension
+        ' The interval is shown in whole seconds, e.g. 00:01:30 becomes 90.
+        Me.CopiesSpinEdit.Value = New Decimal(My.Settings.FileCheckInterval.TotalSeconds)
+        Me.EnableLoggingCheckBox.Checked = My.Settings.EnableLogging
+        Me.AutoPrintCheckBox.Checked = My.Settings.AutoPrint
+        Me.AutoStartCheckBox.Checked = My.Settings.AutoStart
+        Me.BarcodeTextBox.Text = My.Settings.Barcode
+        ' SelectedIndex throws if the stored index is beyond the item count.
+        Me.PaperSizeComboBox.SelectedIndex = My.Settings.PaperSize
+        Me.PortTextBox2.Text = My.Settings.Port.ToString()
+        _formValidator.SetBinding(DescriptionTextBox, My.Settings.Description, CUInt(ResourceBlob.ReadInt(9184)), CUInt(ResourceBlob.ReadInt(9188)), ResourceBlob.ReadInt(9192) <> 0, ResourceBlob.ReadInt(9196) <> 0)
+        _formValidator.SetBinding(PasswordTextBox, My.Settings.Password, CUInt(ResourceBlob.ReadInt(9200)), CUInt(ResourceBlob.ReadInt(9204)), ResourceBlob.ReadInt(9208) <> 0, ResourceBlob.ReadInt(9212) <> 0)
+        ' Each stored time of day is placed on today's date, e.g. 07:30 becomes today at 07:30.
+        Me.StartDatePicker.Value = Now.Date.Add(My.Settings.StartTime)
+        Me.EndDatePicker.Value = Now.Date.Add(My.Settings.EndTime)
+        Me.DefaultDatePicker.Value = Now.Date.Add(My.Settings.DefaultTime)
+        _formValidator.SetBinding(LabelTextBox, My.Settings.Label)
+        _formValidator.SetBinding(DatabaseTextBox, My.Settings.Database, ResourceBlob.ReadDouble(9216), ResourceBlob.ReadDouble(9224), ResourceBlob.ReadInt(9232), ResourceBlob.ReadInt(9236) <> 0, ResourceBlob.ReadInt(9240) <> 0)
+        _formValidator.SetBinding(FourthTextBox, My.Settings.Interval.ToString(), ResourceStrings.ReadString(11671), ResourceBlob.ReadInt(9244) <> 0)
+        ' FindStringExact ignores case and returns -1, leaving no selection, when the stored
+        ' printer is not in the list, so the list must be filled first.
+        Me.PrinterComboBox.SelectedIndex = Me.PrinterComboBox.FindStringExact(My.Settings.Printer)
+        _formValidator.SetBinding(HostAddressTextBox, My.Settings.HostAddress.Trim())
+        _expectedText = Me.HostAddressTextBox.Text.Trim()
+    End Sub
+End Class

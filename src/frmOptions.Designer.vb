@@ -1,0 +1,54 @@
+Partial Class frmOptions
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PrinterLabel As System.Windows.Forms.Label
+    Friend WithEvents ServerLabel As System.Windows.Forms.Label
+    Friend WithEvents SaveButton As System.Windows.Forms.Button
+    Friend WithEvents CancelButton As System.Windows.Forms.Button
+    Friend WithEvents EnableLoggingCheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents TimeoutLabel As System.Windows.Forms.Label
+    Friend WithEvents TimeoutTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents PortLabel As System.Windows.Forms.Label
+    Friend WithEvents PortTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents HostLabel As System.Windows.Forms.Label
+    Friend WithEvents HostTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents UserLabel As System.Windows.Forms.Label
+    Friend WithEvents UserTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents BrowseButton2 As System.Windows.Forms.Button
+    Friend WithEvents PasswordLabel As System.Windows.Forms.Label
+    Friend WithEvents HostAddressTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents TestButton As System.Windows.Forms.Button
+    Friend WithEvents FolderLabel As System.Windows.Forms.Label
+    Friend WithEvents FileNameLabel As System.Windows.Forms.Label
+    Friend WithEvents HostTextBox2 As System.Windows.Forms.TextBox
+    Friend WithEvents FileExtensionLabel As System.Windows.Forms.Label
+    Friend WithEvents FileExtensionTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents CopiesLabel As System.Windows.Forms.Label
+    Friend WithEvents PaperSizeLabel As System.Windows.Forms.Label
+    Friend WithEvents MarginLabel As System.Windows.Forms.Label
+    Friend WithEvents MarginTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ScaleLabel As System.Windows.Forms.Label
+    Friend WithEvents PrinterNameConfirmTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents ChooseFontButton As System.Windows.Forms.Button
+    Friend WithEvents FontLabel As System.Windows.Forms.Label
+    Friend WithEvents ContactTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents FontSizeLabel As System.Windows.Forms.Label
+    Friend WithEvents DatabaseTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents OrientationLabel As System.Windows.Forms.Label
+    Friend WithEvents MainTabControl As System.Windows.Forms.TabControl
+    Friend WithEvents GeneralTab As System.Windows.Forms.TabPage
+    Friend WithEvents ConnectionTab As System.Windows.Forms.TabPage
+    Friend WithEvents LoggingTab As System.Windows.Forms.TabPage
+    Friend WithEvents PrintingTab As System.Windows.Forms.TabPage
+    Friend WithEvents AdvancedTab As System.Windows.Forms.TabPage
+    Friend WithEvents AddPrinterButton As System.Windows.Forms.Button
+    Friend WithEvents RemovePrinterButton As System.Windows.Forms.Button
+    Friend WithEvents PrinterListLabel As System.Windows.Forms.Label
+    Friend WithEvents ButtonLayoutPanel As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents OkButton As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton As System.Windows.Forms.Button
+    Friend WithEvents LabelTextBox As System.Windows.Forms.TextBox
+    Friend WithEvents LogBrowseButton As System.Windows.Forms.Button
+    Friend WithEvents ApplyButton2 As System.Windows.Forms.Button
+    Friend WithEvents PrinterGroupBox As System.Windows.Forms.GroupBox
+End Class
