@@ -1,0 +1,2 @@
+Friend Module Placeholder
+End Module
