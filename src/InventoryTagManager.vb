@@ -19,7 +19,7 @@ Public Class InventoryTagManager
          End If
       Catch ex As System.Exception
          ' A null record or TagId also ends here; it is logged and nothing is added.
-         LogSource.WriteToLog(RenleTro.Logger.LogLevel.Error, "UpsertTagRecord: {0}", ex.Message)
+         RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Error, "UpsertTagRecord: {0}", ex.Message)
       End Try
    End Sub
 End Class

@@ -1,3 +1,4 @@
+Imports Sector = RenleTro.Logger
 Imports NorthernApex
 Imports NorthernApex.CabineTRACK.AWC
 Imports System.ComponentModel
@@ -165,7 +166,7 @@ Partial Public Class frmMain
         If My.Settings.OfflineMode Then Return
 
         Dim obs As TagObservation = New TagObservation
-        obs.Timestamp = Sector.getTime
+        obs.Timestamp = Now
         obs.ObsType = TagObservation.ObservationType.AWCTagObserved
         obs.ReaderId = ResourceBlob.ReadInt(4456)
         obs.Antenna = ResourceBlob.ReadInt(4460)
