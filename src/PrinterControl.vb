@@ -1,3 +1,4 @@
+Imports RenleTro
 Imports RenleTro.Logger
 Imports RenleTro.Extensions
 Imports System.Threading
@@ -202,8 +203,8 @@ Public Class PrinterControl
   Public ReadOnly Property Printer_dpm As Integer
     Get
       ' Returns 0 when there is no printer or it has no current configuration.
-      If (Me.mPrinter IsNot Nothing) AndAlso (Me.mPrinter.GetCurrentConfiguration() IsNot Nothing) Then
-        Return Me.mPrinter.GetCurrentConfiguration().Dpi
+      If (Me.mPrinter IsNot Nothing) AndAlso (Me.mPrinter.HostId IsNot Nothing) Then
+        Return Me.mPrinter.HostId.Dpi
       Else
         Return 0
       End If
@@ -257,9 +258,9 @@ Public Class PrinterControl
     End If
 
     ' Get the Host ID.
-    If (p.GetCurrentHostIdentification(hostId)) Then
+    If (p.GetHostId(hostId)) Then
       ' ... and the Host status.
-      If (p.GetCurrentHostStatus(hostResp)) Then
+      If (p.GetHostStatus(hostResp)) Then
         bRetVal = True
       Else
         hostId = Nothing
@@ -332,7 +333,7 @@ Public Class PrinterControl
             Case WaitHandle.WaitTimeout
               ' A failed identification query is treated as a lost printer. Dropping the
               ' connection makes IsConnected False, so the next pass goes through InitMain.
-              If Not mPrinter.GetCurrentHostIdentification(mHostId) Then
+              If Not mPrinter.GetHostId(mHostId) Then
                 ' printer disconnected.
                 SetState(CtrlState.Idle)
                 HandleConnectionLoss()
@@ -443,7 +444,7 @@ Public Class PrinterControl
       mPrinter.Disconnect()
     End If
 
-    Return mPrinter.Connect(IPAddress, 9100)
+    Return mPrinter.ConnectEthernet(IPAddress, 9100)
   End Function
 
   ''' <summary>
@@ -499,7 +500,7 @@ Public Class PrinterControl
       ' reported as False.
       bRetVal = IsConnected
       If bRetVal Then
-        bRetVal = mPrinter.Send(Format)
+        bRetVal = mPrinter.SendData(Format)
       End If
 
     Catch e As Exception
@@ -522,7 +523,7 @@ Public Class PrinterControl
     If SendFormat(LabelFormat) Then
       ' True means only that the send succeeded. The response text is handed back as is and not
       ' inspected here.
-      ErrorMessage = mPrinter.ReadResponse(PRINT_TIMEOUT)
+      ErrorMessage = mPrinter.GetReply(PRINT_TIMEOUT)
       Return True
     End If
 

@@ -2,6 +2,7 @@ Imports System.IO.Ports
 Imports RenleTro
 Imports RenleTro.Communications
 Imports RenleTro.Utility
+Imports Threading = System.Threading
 
 Public Class ZebraComm
 
@@ -123,7 +124,7 @@ Public Class ZebraComm
         End Function
 
         Public Overrides Function ToString() As String
-            Return String.Format("Model:{0}" & vbCrLf & "SoftwareVersion:{1}" & vbCrLf & "dpm:{2}" & vbCrLf & "MemorySize:{3}" & vbCrLf & "Options:{4}", Model, SoftwareVersion, Dpi.ToString(), MemorySize.ToString(), Options)
+            Return String.Format("Model:{0}" & vbCrLf & "SoftwareVersion:{1}" & vbCrLf & "dpm:{2}" & vbCrLf & "MemorySize:{3}" & vbCrLf & "Options:{4}", Model, SoftwareVersion, Dpi.ToString(), MemorySize, Options)
         End Function
 
         Public Shared Function Parse(ByVal value As String) As HostIdentificationRecord
