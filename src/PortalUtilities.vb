@@ -61,6 +61,13 @@ Public Class PalletGroup
     End Get
   End Property
 
+  Public ReadOnly Property ElapsedTime As DateTime
+    Get
+      ' The remaining scan time shown as a time of day, so that a time format such as "T" applies.
+      Return DateTime.MinValue.Add(RemaingScanTime)
+    End Get
+  End Property
+
   Public ReadOnly Property PalletLineItems As SortedList(Of String, PalletLineItem)
     Get
       Return mPalletLineItems
@@ -266,6 +273,13 @@ Public Class PalletGroup
     mPalletLineItems.Clear()
   End Sub
 
+
+  ''' <summary>
+  ''' The line item key for an item code; with a location, the two are joined as "location/item".
+  ''' </summary>
+  Public Shared Function MakeLineItemKeyStr(ByVal LocationId As String, ByVal ItemCode As String) As String
+    Return If(String.IsNullOrEmpty(LocationId), ItemCode, LocationId & "/" & ItemCode)
+  End Function
 
   Public Function Clone() As PalletGroup
     Dim ret As PalletGroup = New PalletGroup(Me.TotalPalletQty, Me.ScanDuration)

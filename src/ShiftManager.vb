@@ -68,7 +68,7 @@ Public Class ShiftManager
 
     Public Sub GetCurrentStartShiftDateTimeAndShift(ByVal AtDateTime As Date,
                                         ByRef StartShiftDateTime As Date,
-                                        ByRef ShiftNum As Integer)
+                                        Optional ByRef ShiftNum As Integer = 0)
 
         Dim StartOffsetSec As Int32
         Dim ShiftIndex As Int32

@@ -17,16 +17,16 @@ Public Class TagManager
     Public Sub New(ByVal ShiftMgr As ShiftManager)
         mShiftMgr = ShiftMgr
 
-        mFilterValue = CType(My.Settings.TagMgrFilterValue, CALVENEX.CALVENEX96.FilterValues)
+        mFilterValue = CType(My.Settings.CALVENEX96_FilterValue, CALVENEX.CALVENEX96.FilterValues)
         mProcCode = CALVENEX.CALVENEX96.ProcessCodes.NoneSpecified
         mItemNumber = "0000000000000 "
-        mMfrCode = My.Settings.TagMgrMfrCode
-        mPlantCode = My.Settings.TagMgrPlantCode
-        mStationId = My.Settings.TagMgrStationId
+        mMfrCode = My.Settings.CALVENEX96_MfrCode
+        mPlantCode = My.Settings.CALVENEX96_PlantCode
+        mStationId = My.Settings.CALVENEX96_StationId
 
-        mLastStartShiftDateTime = My.Settings.LastTagMgrStartShiftDateTime
-        mLastShiftNum = My.Settings.LastTagMgrShiftNumber
-        mLastSerialNumber = My.Settings.LastTagMgrSerialNumber
+        mLastStartShiftDateTime = My.Settings.LastStartShiftDateTime
+        mLastShiftNum = My.Settings.LastShiftNum
+        mLastSerialNumber = My.Settings.LastSerialNumber
     End Sub
 #End Region
 #Region "Public Properties"
@@ -77,13 +77,13 @@ Public Class TagManager
             ' tag is taken.
             If Advance AndAlso oTagId IsNot Nothing Then
                 mLastStartShiftDateTime = dt
-                My.Settings.LastTagMgrStartShiftDateTime = mLastStartShiftDateTime
+                My.Settings.LastStartShiftDateTime = mLastStartShiftDateTime
 
                 mLastShiftNum = sn
-                My.Settings.LastTagMgrShiftNumber = mLastShiftNum
+                My.Settings.LastShiftNum = mLastShiftNum
 
                 mLastSerialNumber = ss
-                My.Settings.LastTagMgrSerialNumber = mLastSerialNumber
+                My.Settings.LastSerialNumber = mLastSerialNumber
 
                 ' All three values are set before the single Save, so they are saved together.
                 My.Settings.Save()
@@ -110,7 +110,7 @@ Public Class TagManager
         ' On a new shift the serial restarts at 0 and is incremented below, so the first tag of a
         ' shift gets serial 1. Within a shift, a stored serial of 41 yields 42.
         If IsPastCurrentShift(dtNow, CurStartShiftDateTime) Then
-            mShiftMgr.FindStartShiftDateTime(dtNow, CurStartShiftDateTime, CurShiftNum)
+            mShiftMgr.GetCurrentStartShiftDateTimeAndShift(dtNow, CurStartShiftDateTime, CurShiftNum)
             CurSerialNumber = 0
         End If
 
@@ -134,13 +134,13 @@ Public Class TagManager
     Protected Function IsPastCurrentShift(ByVal CheckDateTime As DateTime, _
                                           ByVal CurStartShiftDateTime As DateTime) As Boolean
         Dim tmpStartDateTime As DateTime
-        mShiftMgr.FindStartShiftDateTime(CheckDateTime, tmpStartDateTime)
+        mShiftMgr.GetCurrentStartShiftDateTimeAndShift(CheckDateTime, tmpStartDateTime)
 
         ' A shift start earlier than the stored one, such as after the clock is set back, is
         ' refused rather than reusing serials.
         If tmpStartDateTime.CompareTo(CurStartShiftDateTime) < 0 Then
             Dim tmpShiftDateTime As DateTime
-            mShiftMgr.FindStartShiftDateTime(CheckDateTime, tmpShiftDateTime)
+            mShiftMgr.GetCurrentStartShiftDateTimeAndShift(CheckDateTime, tmpShiftDateTime)
             Dim errMsg As String
             errMsg = String.Format("The new date ProcStartShiftDateTime, {0}, is less than the current shift Start, {1}, with shift, {2}", tmpStartDateTime, CurStartShiftDateTime, tmpShiftDateTime)
             Throw New ApplicationException(errMsg)

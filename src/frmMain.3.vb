@@ -82,9 +82,9 @@ Partial Public Class frmMain
                     _hostControl = Holders.InternalHolder027.InvokeStatic(Holders.InstanceHolder12.Invoke(Holders.SingletonHolder033.InvokeStatic()), Holders.HostPortReader.Invoke(Holders.SingletonHolder033.InvokeStatic()), Holders.InstanceHolder1342.Invoke(Holders.SingletonHolder033.InvokeStatic()))
                     ' The three handlers are attached before the later calls on the new instance,
                     ' so any event those calls raise reaches this form.
-                    Holders.SingletonHolder138.Invoke(_hostControl, New NorthernApex.CabineTRACK.Primewood.HostControl.ConnectionStatusChangedDelegate(AddressOf HandleConnectionStatusChanged))
-                    Holders.SharedHolder041.Invoke(_hostControl, New NorthernApex.CabineTRACK.Primewood.HostControl.TagObservationSentDelegate(AddressOf HandleTagObservationSent))
-                    Holders.SharedHolder081.Invoke(_hostControl, New NorthernApex.CabineTRACK.Primewood.HostControl.TagObservationStoredDelegate(AddressOf HandleTagObservationStored))
+                    Holders.SingletonHolder138.Invoke(_hostControl, New RenleTro.CabineTRACK.Lordezo.HostControl.ConnectionStatusChangedDelegate(AddressOf HandleConnectionStatusChanged))
+                    Holders.SharedHolder041.Invoke(_hostControl, New RenleTro.CabineTRACK.Lordezo.HostControl.TagObservationSentDelegate(AddressOf HandleTagObservationSent))
+                    Holders.SharedHolder081.Invoke(_hostControl, New RenleTro.CabineTRACK.Lordezo.HostControl.TagObservationStoredDelegate(AddressOf HandleTagObservationStored))
                     Holders.SingletonHolder096.Invoke(_hostControl)
                     Holders.SelfHolder141.Invoke(_hostControl, Holders.ResourceBlob.ReadInt(3784) <> 0, Holders.ResourceBlob.ReadInt(3788) <> 0, Holders.ResourceBlob.ReadInt(3792) <> 0)
                     UpdateHostStatus()

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
-Imports NorthernApex.CabineTRACK.Primewood
-Imports NorthernApex
+Imports RenleTro.CabineTRACK.Lordezo
+Imports Logger = RenleTro.Logger
 
 Partial Public Class frmMain
     Inherits Form
@@ -21,7 +21,7 @@ Partial Public Class frmMain
 
         If Not (PerformBasicItemNumValidation(strItemNum)) Then Return False
 
-        If (My.Settings.UseCsvItemList) Then
+        If (My.Settings.RunSystemStandAlone) Then
 
             Dim objItemRecord As ItemRecord = Nothing
 
@@ -35,7 +35,7 @@ Partial Public Class frmMain
 
                     Return False
                 Else
-                    _tagManager.CurrentProcessCode = objItemRecord.ProcessCode
+                    _tagManager.ProcessCode = objItemRecord.ProcessCode
                 End If
 
                 Return True
@@ -59,7 +59,7 @@ Partial Public Class frmMain
 
                     Return False
                 Else
-                    _tagManager.CurrentProcessCode = bytProcessCode
+                    _tagManager.ProcessCode = bytProcessCode
                 End If
 
                 Return True
@@ -84,7 +84,7 @@ Partial Public Class frmMain
 
         If My.Settings.StagingBypass Then Return True     'No validation is happening
 
-        If (My.Settings.UseCsvItemList) Then
+        If (My.Settings.RunSystemStandAlone) Then
 
             Dim objItemRecord As ItemRecord = Nothing
 
@@ -111,7 +111,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Protected Function CheckPasswordEntry(ByVal EncryptedValidPassword As String, _
+    Protected Friend Function CheckPasswordEntry(ByVal EncryptedValidPassword As String, _
                                           Optional ByRef Cancelled As Boolean = False) As Boolean
 
 
@@ -123,7 +123,7 @@ Partial Public Class frmMain
 
             If objfrmPassword.ShowDialog() = Windows.Forms.DialogResult.OK Then
 
-                Select Case Cryptography.EncryptStringMD5(objfrmPassword.EnteredPassword) = EncryptedValidPassword
+                Select Case Security.EncryptStringMD5(objfrmPassword.EnteredPassword) = EncryptedValidPassword
 
                     Case True   'Authenticated!
 
@@ -292,7 +292,7 @@ Partial Public Class frmMain
         Dim lstItemBaseRecords As List(Of RFIDItemBaseRecord)
         Dim objItemBaseRecord As RFIDItemBaseRecord
 
-        If (My.Settings.UseCsvItemList) Then
+        If (My.Settings.RunSystemStandAlone) Then
 
             ImportItemsFromCsv()
 

@@ -35,11 +35,11 @@ Partial Public Class frmMain
         Dim answer As DialogResult = MessageBox.Show(Holders.ResourceStrings.ReadString(5342), Holders.ResourceStrings.ReadString(5443), CType(Holders.ResourceBlob.ReadInt(4132), MessageBoxButtons), CType(Holders.ResourceBlob.ReadInt(4136), MessageBoxIcon), CType(Holders.ResourceBlob.ReadInt(4140), MessageBoxDefaultButton), CType(Holders.ResourceBlob.ReadInt(4144), MessageBoxOptions))
       End If
       ' Tags are pooled only after the work succeeds.
-      _palletGroup.TagPool(_itemRecords2)
+      _palletGroup.RFIDItemBaseList = _itemRecords2
     End If
 
     ' The state is updated after every outcome, including cancellation and error.
-    UpdateState(CType(Holders.ResourceBlob.ReadInt(4148), PortalRunState))
+    ChangePortalState(CType(Holders.ResourceBlob.ReadInt(4148), PortalRunState))
   End Sub
 
 #End Region

@@ -1,8 +1,8 @@
 Imports Sector = RenleTro.Logger
-Imports NorthernApex
-Imports NorthernApex.CabineTRACK.AWC
+Imports Logger = RenleTro.Logger
+Imports RenleTro.CabineTRACK.AWC
 Imports System.ComponentModel
-Imports NorthernApex.CabineTRACK.Primewood
+Imports RenleTro.CabineTRACK.Lordezo
 Imports DevExpress.XtraEditors
 Imports Holders
 
@@ -14,7 +14,7 @@ Partial Public Class frmMain
     ''' recently.
     ''' </summary>
     Protected Sub LoadPanel()
-        FooterVersionLabel.Image = MapMessageBoxIcon(_messageIcon)
+        FooterVersionLabel.ImageIndex = MapMessageBoxIcon(_messageIcon)
         FooterLabelThree.Text = _pendingMessage
         FooterLabelThree.TextAlign = GetMessageBoxAlignment(_messageOptions)
         ConfigureButtons(_messageButtons, _messageDefaultButton)
@@ -112,7 +112,7 @@ Partial Public Class frmMain
                 ' The bar position follows the printed count, so it moves only on accepted writes.
                 PrintProgressBar.Position = _currentPrintRun.PrintedQty
                 FooterLabelThree.ForeColor = Color.Green
-                If _currentPrintRun.IsComplete Then
+                If _currentPrintRun.IsDone Then
                     _printingLevel = CType(ResourceBlob.ReadInt(4352), PrintingLevel)
                     FooterLabelThree.ForeColor = Color.Green
                     ShowMessage(ResourceStrings.ReadString(5710), CType(ResourceBlob.ReadInt(4356), MessageBoxButtons), CType(ResourceBlob.ReadInt(4360), MessageBoxIcon), CType(ResourceBlob.ReadInt(4364), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(4368), MessageBoxOptions))
@@ -145,7 +145,7 @@ Partial Public Class frmMain
     ' Build the label command and send it to the printer
     Private Sub PrintLabel()
         Dim command As String
-        Dim template As String = _tagManager.CurrentTag.ToString()
+        Dim template As String = _tagManager.GetNextTag().ToString()
         If My.Settings.TestMode Then
             template = template.Replace(ResourceStrings.ReadString(5995), ResourceStrings.ReadString(6006))
         End If
@@ -153,11 +153,11 @@ Partial Public Class frmMain
         ' makes Format throw a FormatException.
         template = template.Replace(ResourceStrings.ReadString(6017), "")
         ' Placeholders {0}, {1} and {2} take the description, item number and printer name.
-        command = String.Format(template, _currentPrintRun.Description, _currentPrintRun.ItemNumber, _printerControl.PrinterName)
+        command = String.Format(template, _currentPrintRun.Description, _currentPrintRun.ItemNumber, _printerControl.PrinterAddress)
         ' The logged template is the one after replacement, not the tag's original text.
         Sector.log(CType(ResourceBlob.ReadInt(4436), Logger.LogLevel), ResourceStrings.ReadString(6020) & template)
         Sector.log(CType(ResourceBlob.ReadInt(4444), Logger.LogLevel), ResourceStrings.ReadString(6047) & command)
-        _printerControl.Send(command)
+        _printerControl.SendLabelFormat(command)
     End Sub
 
     ' Process tags from the RFID reader
@@ -188,6 +188,7 @@ Partial Public Class frmMain
     Private Sub ShowMessage(txt As String, buttons As MessageBoxButtons, icon As MessageBoxIcon, default_button As MessageBoxDefaultButton, options As MessageBoxOptions)
         ' Stored for LoadPanel, which builds the panel from these fields.
         _pendingMessage = txt : _messageButtons = buttons : _messageIcon = icon : _messageDefaultButton = default_button : _messageOptions = options
+        LoadPanel()
 
         ' Prepare everything first, then display it.
         Me.Activate()

@@ -125,6 +125,8 @@ Partial Public Class frmMain
 
 	Protected Overloads Sub ChangePortalState(ByVal NewState As PortalRunState)
 		Try
+			_portalRunState = NewState
+			EnableControlBasedOnRunState(Me, IsLlrpReady)
 		Catch ex As Exception
 			Log.Write(LogLevel.Error, "ChangePortalState() - Exception: {0}", ex)
 		End Try
@@ -151,7 +153,7 @@ Partial Public Class frmMain
 	Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs)
 		ClearGrids()
 
-		_palletGroup = New PalletGroup(Guid.NewGuid(), _itemRecords2)
+		_palletGroup = New PalletGroup(CInt(Val(ItemNumberTextBox.Text)), My.Settings.PalletScanTimer)
 
 
 		_palletGroup.ExpectedItemNumber = ExpectedItemNumberTextBox.Text

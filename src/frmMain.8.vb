@@ -150,7 +150,7 @@ Partial Public Class frmMain
         StaticHolder028.Invoke(Me, ResourceBlob.ReadInt(4944) <> 0)
     End Sub
 
-    Protected Sub LogPalletToHost(GroupId As String)
+    Protected Friend Sub LogPalletToHost(GroupId As String)
         Dim timestamp As DateTime
         Dim tagId As String
         Dim observation As TagObservation
@@ -192,7 +192,7 @@ Partial Public Class frmMain
         Dim statusText As String = InstanceHolder1332.Execute(ResourceStrings.ReadString(6725), If(connected, ResourceStrings.ReadString(5051), ResourceStrings.ReadString(5034)))
         SharedHolder060.Invoke(JobIdLabel, statusText)
         StaticHolder116.Invoke(JobIdLabel, If(connected, SuccessColor.Execute(), SelfHolder062.Execute()))
-        LabelFontSetter.Invoke(JobIdLabel, If(connected, InternalHolder038.Execute(), DefaultSlot068.Execute()))
+        LabelFontSetter.Invoke(JobIdLabel, If(connected, InternalHolder038.Execute(), ConnectionStatusFontWarning))
     End Sub
 
     Private Sub ApplyShiftChange(manager As ShiftManager)
@@ -218,7 +218,7 @@ Partial Public Class frmMain
         SharedHolder060.Invoke(FooterLabelTwo, InstanceHolder98.Execute(format, IntegerRefWrapper.Execute(shiftNumber), SingletonHolder090.Invoke(_shiftManager)))
     End Sub
 
-    Protected Sub UpgradeMySettings()
+    Protected Friend Sub UpgradeMySettings()
         If Not SingletonHolder085.Invoke(SingletonHolder033.Execute()) Then
             SettingsActionHolder.Invoke(SingletonHolder033.Execute())
             SharedHolder067.Invoke(SingletonHolder033.Execute(), ResourceBlob.ReadInt(4972) <> 0)

@@ -97,6 +97,10 @@ Partial Public Class frmMain
         PrinterFailed
         PrintComplete
         Unknown
+        RePrint_Menu
+        PrintingExtra
+        BadTags
+        Manual_Print
     End Enum
 
     Public Class RFIDPrintLogRecord

@@ -20,11 +20,11 @@ Partial Public Class frmOptions
     Private Sub BtnChangePasswordClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Only a trimmed match with the stored admin password lets the change go ahead; otherwise
         ' a message is shown and nothing is stored.
-        If Trim(Me.ContactTextBox.Text) = My.Settings.AdminPassword Then
+        If EncryptStringMD5(Trim(Me.ContactTextBox.Text)) = My.Settings.AdminPassword Then
             ' The new entry and its confirmation must match exactly, untrimmed, but the stored
             ' value is trimmed.
             If Me.MarginTextBox.Text = Me.PrinterNameConfirmTextBox.Text Then
-                My.Settings.AdminPassword = Trim(Me.MarginTextBox.Text)
+                My.Settings.AdminPassword = EncryptStringMD5(Trim(Me.MarginTextBox.Text))
                 ' Saved at once, so the new password stays even if the dialog is then cancelled.
                 My.Settings.Save()
                 ' Clearing the three fields means a further change needs the current password
@@ -64,30 +64,30 @@ Partial Public Class frmOptions
         ShowTab(TryCast(Ctrl.Parent, TabPage), Nothing)
     End Sub
     Private Sub OpenBoundObjects()
-        _formValidator.SetBinding(HostTextBox2, My.Settings.Host)
-        Me.FileExtensionTextBox.Text = My.Settings.FileExtension
+        _formValidator.SetBinding(HostTextBox2, My.Settings.HostIPAddress)
+        Me.FileExtensionTextBox.Text = My.Settings.StationName
         ' The interval is shown in whole seconds, e.g. 00:01:30 becomes 90.
-        Me.CopiesSpinEdit.Value = New Decimal(My.Settings.FileCheckInterval.TotalSeconds)
-        Me.EnableLoggingCheckBox.Checked = My.Settings.EnableLogging
-        Me.AutoPrintCheckBox.Checked = My.Settings.AutoPrint
-        Me.AutoStartCheckBox.Checked = My.Settings.AutoStart
-        Me.BarcodeTextBox.Text = My.Settings.Barcode
+        Me.CopiesSpinEdit.Value = New Decimal(My.Settings.PalletScanTimer.TotalSeconds)
+        Me.EnableLoggingCheckBox.Checked = My.Settings.PalletID_IsMandatory
+        Me.AutoPrintCheckBox.Checked = My.Settings.RunSystemStandAlone
+        Me.AutoStartCheckBox.Checked = My.Settings.LabelTagUMIBitSet
+        Me.BarcodeTextBox.Text = My.Settings.ItemNumberFileLocation
         ' SelectedIndex throws if the stored index is beyond the item count.
-        Me.PaperSizeComboBox.SelectedIndex = My.Settings.PaperSize
-        Me.PortTextBox2.Text = My.Settings.Port.ToString()
-        _formValidator.SetBinding(DescriptionTextBox, My.Settings.Description, CUInt(ResourceBlob.ReadInt(9184)), CUInt(ResourceBlob.ReadInt(9188)), ResourceBlob.ReadInt(9192) <> 0, ResourceBlob.ReadInt(9196) <> 0)
-        _formValidator.SetBinding(PasswordTextBox, My.Settings.Password, CUInt(ResourceBlob.ReadInt(9200)), CUInt(ResourceBlob.ReadInt(9204)), ResourceBlob.ReadInt(9208) <> 0, ResourceBlob.ReadInt(9212) <> 0)
+        Me.PaperSizeComboBox.SelectedIndex = My.Settings.CALVENEX96_FilterValue
+        Me.PortTextBox2.Text = My.Settings.CALVENEX96_MfrCode.ToString()
+        _formValidator.SetBinding(DescriptionTextBox, My.Settings.CALVENEX96_PlantCode, CUInt(ResourceBlob.ReadInt(9184)), CUInt(ResourceBlob.ReadInt(9188)), ResourceBlob.ReadInt(9192) <> 0, ResourceBlob.ReadInt(9196) <> 0)
+        _formValidator.SetBinding(PasswordTextBox, My.Settings.CALVENEX96_StationId, CUInt(ResourceBlob.ReadInt(9200)), CUInt(ResourceBlob.ReadInt(9204)), ResourceBlob.ReadInt(9208) <> 0, ResourceBlob.ReadInt(9212) <> 0)
         ' Each stored time of day is placed on today's date, e.g. 07:30 becomes today at 07:30.
-        Me.StartDatePicker.Value = Now.Date.Add(My.Settings.StartTime)
-        Me.EndDatePicker.Value = Now.Date.Add(My.Settings.EndTime)
-        Me.DefaultDatePicker.Value = Now.Date.Add(My.Settings.DefaultTime)
-        _formValidator.SetBinding(LabelTextBox, My.Settings.Label)
-        _formValidator.SetBinding(DatabaseTextBox, My.Settings.Database, ResourceBlob.ReadDouble(9216), ResourceBlob.ReadDouble(9224), ResourceBlob.ReadInt(9232), ResourceBlob.ReadInt(9236) <> 0, ResourceBlob.ReadInt(9240) <> 0)
-        _formValidator.SetBinding(FourthTextBox, My.Settings.Interval.ToString(), ResourceStrings.ReadString(11671), ResourceBlob.ReadInt(9244) <> 0)
+        Me.StartDatePicker.Value = Now.Date.Add(My.Settings.Shift1StartTime)
+        Me.EndDatePicker.Value = Now.Date.Add(My.Settings.Shift2StartTime)
+        Me.DefaultDatePicker.Value = Now.Date.Add(My.Settings.Shift3StartTime)
+        _formValidator.SetBinding(LabelTextBox, My.Settings.ReaderIPAdrs)
+        _formValidator.SetBinding(DatabaseTextBox, My.Settings.ReaderTxPower_dBm, ResourceBlob.ReadDouble(9216), ResourceBlob.ReadDouble(9224), ResourceBlob.ReadInt(9232), ResourceBlob.ReadInt(9236) <> 0, ResourceBlob.ReadInt(9240) <> 0)
+        _formValidator.SetBinding(FourthTextBox, My.Settings.ReaderRxSens_dBm.ToString(), ResourceStrings.ReadString(11671), ResourceBlob.ReadInt(9244) <> 0)
         ' FindStringExact ignores case and returns -1, leaving no selection, when the stored
         ' printer is not in the list, so the list must be filled first.
-        Me.PrinterComboBox.SelectedIndex = Me.PrinterComboBox.FindStringExact(My.Settings.Printer)
-        _formValidator.SetBinding(HostAddressTextBox, My.Settings.HostAddress.Trim())
+        Me.PrinterComboBox.SelectedIndex = Me.PrinterComboBox.FindStringExact(My.Settings.Zebra_Com)
+        _formValidator.SetBinding(HostAddressTextBox, My.Settings.HostDBConnectionString.Trim())
         _expectedText = Me.HostAddressTextBox.Text.Trim()
     End Sub
 End Class

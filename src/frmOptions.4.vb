@@ -2,6 +2,7 @@ Imports RenleTro.Windows.Forms
 Imports RenleTro.CabineTRACK.Lordezo.Settings
 Imports RenleTro.CabineTRACK.Lordezo
 Imports System.Drawing.Printing
+Imports Utility = RenleTro.Utility
 Partial Class frmOptions
     Inherits System.Windows.Forms.Form
 

@@ -15,6 +15,15 @@ Namespace My
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.CabineTRACK_Printer_Portal.frmMain
         End Sub
+
+        ''' <summary>
+        ''' The item file named in the settings, with environment variables such as %USERPROFILE% expanded.
+        ''' </summary>
+        Friend ReadOnly Property GetItemFilePath As String
+            Get
+                Return Environment.ExpandEnvironmentVariables(My.Settings.ItemNumberFileLocation)
+            End Get
+        End Property
     End Class
 
 End Namespace

@@ -1,3 +1,7 @@
+Option Strict On
+Option Explicit On
+
+
 Imports CabineTRACK_Printer_Portal
 Namespace My
     
@@ -17,7 +21,7 @@ Namespace My
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
     Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
         If My.Application.SaveMySettingsOnExit Then
-            Global.App.Singletons.SettingsModule.Settings.Save()
+            Global.CabineTRACK_Printer_Portal.My.SettingsModule.Settings.Save()
         End If
     End Sub
 #End If
@@ -385,10 +389,58 @@ Namespace My
                 Me("VerboseLoggingEnabled") = value
             End Set
         End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("")>  _
+        Public Property AdminPassword() As String
+            Get
+                Return CType(Me("AdminPassword"),String)
+            End Get
+            Set
+                Me("AdminPassword") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property StagingBypass() As Boolean
+            Get
+                Return CType(Me("StagingBypass"),Boolean)
+            End Get
+            Set
+                Me("StagingBypass") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property OfflineMode() As Boolean
+            Get
+                Return CType(Me("OfflineMode"),Boolean)
+            End Get
+            Set
+                Me("OfflineMode") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public Property TestMode() As Boolean
+            Get
+                Return CType(Me("TestMode"),Boolean)
+            End Get
+            Set
+                Me("TestMode") = value
+            End Set
+        End Property
     End Class
 End Namespace
 
-Namespace Global.App.Singletons
+Namespace My
     
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
      Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
@@ -398,6 +450,21 @@ Namespace Global.App.Singletons
         Friend ReadOnly Property Settings() As My.MySettings
             Get
                 Return My.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
+
+Namespace Global.Holders
+    
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
+    Friend Module SettingsAccess
+        
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.CabineTRACK_Printer_Portal.My.MySettings
+            Get
+                Return Global.CabineTRACK_Printer_Portal.My.MySettings.Default
             End Get
         End Property
     End Module

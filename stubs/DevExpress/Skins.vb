@@ -13,6 +13,14 @@ End Namespace
 
 Namespace DevExpress.Skins
 
+    Public Class SkinManager
+        Public Shared Property FormSkinsEnabled As Boolean
+
+        Public Shared Sub EnableFormSkins()
+            FormSkinsEnabled = True
+        End Sub
+    End Class
+
     Public Class TabSkins
         Public Const SkinTabHeader As String = "TabHeader"
         Private Shared ReadOnly _skins As New Dictionary(Of LookAndFeel.UserLookAndFeel, Skin)
