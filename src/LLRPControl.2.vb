@@ -58,12 +58,12 @@ Partial Public Class LLRPControl
 
 #Region "Public Functions"
     Public Sub StartWriteTag(ByVal AntennaId As UInt16, ByVal TimeOut_ms As UInt32, ByVal TagData As EPCEncoding)
-        Dim Request As WriteTagRequest = WriteTagRequest.CreateWriteTagRequest(AntennaId, TagData, False, TimeOut_ms)
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.WriteTagStart, Request))
+        Dim Request As WriteTagRequest = New WriteTagRequest(AntennaId, TagData, False, TimeOut_ms)
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.WriteTagStart, Request))
     End Sub
     Public Sub StartReWriteTag(ByVal AntennaId As UInt16, ByVal TimeOut_ms As UInt32, ByVal TagData As EPCEncoding)
-        Dim Request As WriteTagRequest = WriteTagRequest.CreateWriteTagRequest(AntennaId, TagData, True, TimeOut_ms)
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.ReWriteTagStart, Request))
+        Dim Request As WriteTagRequest = New WriteTagRequest(AntennaId, TagData, True, TimeOut_ms)
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.ReWriteTagStart, Request))
     End Sub
 
     Public Function StopWriteTagWithWait(Optional ByVal Timeout_ms As Integer = 1500) As Boolean
@@ -79,18 +79,18 @@ Partial Public Class LLRPControl
         Return WriteTagStopped
     End Function
     Public Sub StopWriteTag()
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.WriteTagStop))
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.WriteTagStop))
     End Sub
 
     Public Sub StartRecodeTag(ByVal CurrentItemNum As String, ByVal NewItemNum As String, ByVal NewProcCode As CALVENEX96.ProcessCodes, ByVal NumTagsToRecode As Int32)
-        Dim Request As RecodeTagRequest = RecodeTagRequest.CreateRecodeTagRequest(0, CurrentItemNum, NewItemNum, NewProcCode, NumTagsToRecode)
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.RecodeTagStart, Request))
+        Dim Request As RecodeTagRequest = New RecodeTagRequest(0, CurrentItemNum, NewItemNum, NewProcCode, NumTagsToRecode)
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.RecodeTagStart, Request))
     End Sub
 
     Public Sub StartFinishRecodeTag(ByVal PaintedItemList As List(Of PaintedItemRecord), ByVal IsUnRecode As Boolean)
         ' The previous request is replaced even when the list is Nothing, in which case no
         ' event is queued and the new request stays empty.
-        mFinishTagRequest = FinishTagRequest.CreateFinishTagRequest(IsUnRecode)
+        mFinishTagRequest = New FinishTagRequest(IsUnRecode)
         If Not PaintedItemList Is Nothing Then
             For Each PaintedItem As PaintedItemRecord In PaintedItemList
                 ' A recode maps component base to parent base; an un-recode maps parent base
@@ -103,7 +103,7 @@ Partial Public Class LLRPControl
             Next
             ' RecodeTagStop is dispatched together with WriteTagStop and uses the same stop
             ' handling.
-            mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.RecodeTagStop))
+            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.RecodeTagStop))
         Else
             RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "StartFinishRecodeTag called with null list")
         End If
@@ -111,8 +111,8 @@ Partial Public Class LLRPControl
 
     Public Sub StartKillTag(ByVal TimeOut_ms As Int32, ByVal TagToKill As EPCEncoding)
         ' A zero or negative timeout becomes 0, for example -5 gives 0 and 3000 gives 3000.
-        Dim KillRequest As KillTagRequest = KillTagRequest.CreateKillTagRequest(0, TagToKill, If(TimeOut_ms > 0, CUInt(TimeOut_ms), 0UI))
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.KillTag, KillRequest))
+        Dim KillRequest As KillTagRequest = New KillTagRequest(0, TagToKill, If(TimeOut_ms > 0, CUInt(TimeOut_ms), 0UI))
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.KillTag, KillRequest))
     End Sub
     Public Function StopKillTagWithWait(Optional ByVal Timeout_ms As Integer = 1500) As Boolean
         Dim KillStopped As Boolean = False
@@ -126,7 +126,7 @@ Partial Public Class LLRPControl
         Return KillStopped
     End Function
     Public Sub StopKillTag()
-        mEventQueue.Enqueue(CtrlEvent.CreateCtrlEvent(CtrlEventId.CancelKillTag))
+        mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.CancelKillTag))
     End Sub
 #End Region
 
@@ -172,7 +172,7 @@ Partial Public Class LLRPControl
                             ' A False result from DoWork is treated as a lost link;
                             ' DisconnectReader makes the next pass reconnect.
                             If Not mLLRPComm.DoWork(0, CUShort(LLRPConst.READER_EVENT_NOTIFICATION.EventType.GPIPulse)) Then
-                                SetState(CtrlState.CommError)
+                                SetState(CtrlState.Faulted)
                                 DisconnectReader()
                             End If
                     End Select
@@ -181,14 +181,14 @@ Partial Public Class LLRPControl
                 ' Any exception, including an InvalidCastException from DirectCast in
                 ' DispatchEvent, is logged and the loop keeps running rather than ending the
                 ' thread.
-                SetState(CtrlState.CommError)
+                SetState(CtrlState.Faulted)
                 RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "An exception occurred in the thread main method: {0}", ex.Message)
             End Try
         Loop Until Exiting = True
 
         '//Lets do some clean up below
         DisconnectReader()
-        SetState(CtrlState.CommError)
+        SetState(CtrlState.Faulted)
     End Sub
     ''' <summary>
     ''' Runs on the controller thread, so every event raised from here reaches its handlers on
@@ -198,10 +198,10 @@ Partial Public Class LLRPControl
 
         Select Case NextEvent.EventId
             Case CtrlEventId.ReadTag
-                Me.SetState(CtrlState.ReadTagStart)
-                Dim Success As Boolean = ReadTagStart(TryCast(NextEvent.Data, ReadTagRequest))
+                Me.SetState(CtrlState.ReadingTag)
+                Dim Success As Boolean = HandleReadTagRequest(TryCast(NextEvent.Data, ReadTagRequest))
             Case CtrlEventId.CancelReadTag
-                Me.SetState(CtrlState.ReadTagStop)
+                Me.SetState(CtrlState.Idle)
                 Dim Success As Boolean = ReadTagStop(TryCast(NextEvent.Data, ReadTagRequest))
             Case CtrlEventId.TagRead
                 ' TryCast yields Nothing when Data has another type, so the handlers called
@@ -209,36 +209,36 @@ Partial Public Class LLRPControl
                 TagReadDataPreHandling(TryCast(NextEvent.Data, List(Of TagReportData)))
 
             Case CtrlEventId.KillTag
-                Me.SetState(CtrlState.KillTagStart)
-                Dim Success As Boolean = KillTagStart(TryCast(NextEvent.Data, KillTagRequest))
+                Me.SetState(CtrlState.KillingTag)
+                Dim Success As Boolean = HandleKillTagRequest(TryCast(NextEvent.Data, KillTagRequest))
             Case CtrlEventId.CancelKillTag
-                Me.SetState(CtrlState.KillTagStop)
+                Me.SetState(CtrlState.Idle)
                 Dim Success As Boolean = KillTagStop(TryCast(NextEvent.Data, KillTagRequest))
             Case CtrlEventId.TagKilled
                 RaiseEvent TagKilled(Me, TryCast(NextEvent.Data, EPCEncoding), True, Nothing)
             Case CtrlEventId.TagKillFailed
-                RaiseEvent TagKilled(Me, Nothing, False, TryCast(NextEvent.Data, Exception))
+                RaiseEvent TagKilled(Me, Nothing, False, TryCast(NextEvent.Data, String))
 
             Case CtrlEventId.ReadTagStart
-                Me.SetState(CtrlState.ReadTagWait)
-                ReadTagStartPreHandling()
+                Me.SetState(CtrlState.ReadingTag)
+                HandleReadTagStart()
             Case CtrlEventId.TagsRead
                 RaiseEvent TagsRead(Me, TryCast(NextEvent.Data, List(Of EPCEncoding)))
 
             Case CtrlEventId.InventoryStart
-                Me.SetState(CtrlState.InventoryStart)
-                Dim Success As Boolean = GetInventoryStart(TryCast(NextEvent.Data, InventoryRequest))
+                Me.SetState(CtrlState.Inventory)
+                Dim Success As Boolean = HandleInventoryStart(TryCast(NextEvent.Data, InventoryRequest))
             Case CtrlEventId.InventoryStop
                 ' Unlike the other cases, the handling runs before the state change.
                 GetInventoryStopPreHandling()
-                Me.SetState(CtrlState.InventoryStop)
+                Me.SetState(CtrlState.Idle)
 
             Case CtrlEventId.WriteTagStart
-                Me.SetState(CtrlState.WriteTagStart)
-                WriteTagStart(DirectCast(NextEvent.Data, WriteTagRequest))
+                Me.SetState(CtrlState.WritingTag)
+                HandleWriteTagRequest(DirectCast(NextEvent.Data, WriteTagRequest))
             Case CtrlEventId.ReWriteTagStart
-                Me.SetState(CtrlState.ReWriteTag)
-                Dim Success As Boolean = WriteTagStart(DirectCast(NextEvent.Data, WriteTagRequest))
+                Me.SetState(CtrlState.RewritingTag)
+                Dim Success As Boolean = HandleWriteTagRequest(DirectCast(NextEvent.Data, WriteTagRequest))
             Case CtrlEventId.TagWritten
                 ' This only queues WriteTagStop; the state change and stop handling run later
                 ' in the same drain loop, after TagWritten has been raised.
@@ -246,12 +246,12 @@ Partial Public Class LLRPControl
                 RaiseEvent TagWritten(Me, True, TryCast(NextEvent.Data, EPCEncoding), Nothing)
             Case CtrlEventId.TagWriteFailed
                 Me.StopWriteTag()
-                RaiseEvent TagWritten(Me, False, Nothing, TryCast(NextEvent.Data, Exception))
+                RaiseEvent TagWritten(Me, False, Nothing, TryCast(NextEvent.Data, String))
 
             Case CtrlEventId.RecodeTagStop,
                  CtrlEventId.WriteTagStop,
                  CtrlEventId.ReWriteTagStop
-                Me.SetState(CtrlState.WriteTagStop)
+                Me.SetState(CtrlState.Idle)
                 WriteTagStopPreHandling()
         End Select
     End Sub
@@ -266,7 +266,7 @@ Partial Public Class LLRPControl
     Private Sub ConnectReader()
         ' The state stays CommError for the whole attempt and becomes Idle only after
         ' ConfigureReader succeeds.
-        Me.SetState(CtrlState.CommError)
+        Me.SetState(CtrlState.Faulted)
         Dim Success As Boolean = False
         ' A configured IP address takes precedence over the serial port; with neither set,
         ' Success stays False.
@@ -277,7 +277,7 @@ Partial Public Class LLRPControl
         End If
 
         If Not Success Then
-            Me.SetState(CtrlState.CommError)
+            Me.SetState(CtrlState.Faulted)
             ' This blocks the controller thread, so an exit request may take up to 5 seconds
             ' to be noticed.
             Thread.Sleep(5000)

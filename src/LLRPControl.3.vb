@@ -52,7 +52,7 @@ Partial Public Class LLRPControl
     ''' transmit step, because that step reads the power table filled there.
     ''' </summary>
     Protected Function InitDevice() As Boolean
-        Me.mNumAntennas = Settings.Antennas
+        Me.mNumAntennas = mSet.Antennas
         'clear antenna settings
         Me.mAntennaControlList.Clear()
 

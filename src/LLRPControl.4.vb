@@ -104,7 +104,7 @@ Partial Public Class LLRPControl
         If ROAccessReport IsNot Nothing Then
             ' Tag data is queued rather than handled inside this callback. A Nothing report is
             ' dropped without adding a queue entry.
-            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagArrivals, ROAccessReport.TagReportData))
+            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagRead, ROAccessReport.TagReportData))
         End If
     End Sub
 

@@ -36,7 +36,7 @@ Partial Public Class LLRPControl
         ' ID line up. CUShort throws on a key outside 0 to 65535.
         For Each kvp As KeyValuePair(Of Integer, AntennaConfig) In mAntennaConfig
             ' Every antenna gets the same invCommand instance.
-            inventoryParameter.SubParameters.Add(BuildAntennaConfig(CUShort(kvp.Key), kvp.Value.TxPower_dBm,
+            inventoryParameter.SubParameters.Add(BuildAntennaConfiguration(CUShort(kvp.Key), kvp.Value.TxPower_dBm,
                                                                     kvp.Value.RxSensitivity_dBm, invCommand))
         Next
 
@@ -116,7 +116,7 @@ Partial Public Class LLRPControl
         inventoryParameter = New LLRP.InventoryParameterSpec(1, LLRP.AirProtocols.EPCGlobalClass1Gen2)
 
         For Each kvp As KeyValuePair(Of Integer, AntennaConfig) In mAntennaConfig
-            inventoryParameter.SubParameters.Add(BuildAntennaConfig(CUShort(kvp.Key), kvp.Value.TxPower_dBm,
+            inventoryParameter.SubParameters.Add(BuildAntennaConfiguration(CUShort(kvp.Key), kvp.Value.TxPower_dBm,
                                                                     kvp.Value.RxSensitivity_dBm, invCommand))
         Next
 

@@ -169,13 +169,13 @@ Partial Public Class LLRPControl
         If (TagList.Count = &H0) Then
             BlockingEnqueue(mEventQueue, _
                             New CtrlEvent( _
-                                CtrlEventId.TagWriteFail, _
+                                CtrlEventId.TagWriteFailed, _
                                 "TagWriteErrorMessage"))
             Return
         ElseIf (TagList.Count > &H1) Then
             BlockingEnqueue(mEventQueue, _
                             New CtrlEvent( _
-                                CtrlEventId.TagWriteFail, _
+                                CtrlEventId.TagWriteFailed, _
                                 "TooManyTagsDetectedMessage"))
             Return
         End If
@@ -187,12 +187,12 @@ Partial Public Class LLRPControl
         Dim epc96 As EPCEncoding = TagList(&H0)
 
         mROSpec = _
-        ConstructWriteTagROSpec(mWriteTagReq.Timeout_ms)
+        BuildROSpec(mWriteTagReq.Timeout_ms)
         ' Both branches use the same AccessSpecId, so the enable step below addresses
         ' whichever spec was built.
         If (mWriteTagReq.ReWrite) Then
             mAccessSpec = _
-                BuildRecodeAccessSpec( _
+                BuildTagReWriteAccessSpec( _
                     epc96, _
                     mWriteTagReq.TagData, _
                     CUInt(Impinj.AccessSpecId.ExclusionPackageTID), _
@@ -200,7 +200,7 @@ Partial Public Class LLRPControl
                     mROSpec.ROSpecID)
         Else
             mAccessSpec = _
-                BuildWriteTagAccessSpec( _
+                BuildTagWriteAccessSpec( _
                     epc96, _
                     mWriteTagReq.TagData, _
                     CUInt(Impinj.AccessSpecId.ExclusionPackageTID), _

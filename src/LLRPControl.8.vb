@@ -1,11 +1,12 @@
-Imports NorthernApex.RFID.EPCglobal.LLRP
-Imports NorthernApex.RFID.EPCglobal.TDS
-Imports NorthernApex.Logger
-Imports NorthernApex.RFID
+Imports RenleTro.RFID.EPCglobal.LLRP
+Imports RenleTro.RFID.EPCglobal.TDS
+Imports RenleTro.Logger
+Imports mLogger = RenleTro.Logger
+Imports RenleTro.RFID
 
 
 Partial Public Class LLRPControl
-    Inherits NorthernApex.Threading.ThreadManager
+    Inherits RenleTro.Threading.ThreadManager
 
     Private _inventoryTagReadHandler As InventoryTagReadDelegate
 #Region "Finish Tag Variables"
@@ -33,9 +34,9 @@ Partial Public Class LLRPControl
                 ' requested data with part of the tag's current data, so it reflects what the tag
                 ' now holds rather than the request alone.
                 NewEPCTag = New EPCEncoding(EPCTag.ColorCode, _
-                    NorthernApex.Utility.ArrayEx.Concat(Of UShort)( _
-                        NorthernApex.Utility.ArrayEx.GetSubset(Of UShort)(mWriteTagReq.TagData.Data, 1, 4), _
-                        NorthernApex.Utility.ArrayEx.GetSubset(Of UShort)(EPCTag.Data, 4, 8)))
+                    RenleTro.Utility.ArrayEx.Concat(Of UShort)( _
+                        RenleTro.Utility.ArrayEx.GetSubset(Of UShort)(mWriteTagReq.TagData.Data, 1, 4), _
+                        RenleTro.Utility.ArrayEx.GetSubset(Of UShort)(EPCTag.Data, 4, 8)))
             Else
                 ExpectedNewWordCount = 4
                 NewEPCTag = mWriteTagReq.TagData
@@ -45,14 +46,14 @@ Partial Public Class LLRPControl
             ' error event is queued for it.
             If WriteResult.NumWordsWritten = ExpectedNewWordCount Then
                 'Complete!
-                mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.WriteTagComplete, NewEPCTag))
+                mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagWritten, NewEPCTag))
             Else
                 mLogger.Log(LogLevel.Warn, "HandleWriteTagResponse() - Write words mismatch, wrote '{0}', result: '{1}'", WriteResult.NumWordsWritten, WriteResult.Result.ToString())
             End If
 
         Else
             mLogger.Log(LogLevel.Error, "HandleWriteTagResponse() - resulted in error: '{0}'", WriteResult.Result.ToString())
-            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.WriteTagError, WriteResult.Result.ToString()))
+            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagWriteFailed, WriteResult.Result.ToString()))
         End If
     End Sub
 #End Region
@@ -66,7 +67,7 @@ Partial Public Class LLRPControl
         ' started.
         mWriteTagReq = WTR
         'create the roSpec for the tag write
-        mROSpec = CreateROSpec(CType(((1 * 1500) + 1000), UInteger))
+        mROSpec = BuildROSpec(CType(((1 * 1500) + 1000), UInteger))
         ' Add, enable and start must run in this order. Any failure returns False before the later
         ' steps run.
         If AddROSpec(mLLRPComm, mROSpec) = False Then Return False
@@ -82,14 +83,14 @@ Partial Public Class LLRPControl
     ''' </summary>
     Protected Function HandleReadTagStart() As Boolean
         Dim ThreadManaged As Boolean = Me.StartThreadOnly()
-        mROSpec = CreateROSpec()
+        mROSpec = BuildROSpec()
         Dim ROSpecAdded As Boolean = AddROSpec(mLLRPComm, mROSpec)
         Return EnableROSpec(mLLRPComm, mROSpec.ROSpecID)
     End Function
 
     Protected Function HandleReadTagRequest(ByVal ReadTagReq As ReadTagRequest) As Boolean
         Dim ThreadManaged As Boolean = Me.StartThreadOnly()
-        mROSpec = CreateROSpec(ReadTagReq.DurationTime_ms)
+        mROSpec = BuildROSpec(ReadTagReq.DurationTime_ms)
         Dim ROSpecAdded As Boolean = AddROSpec(mLLRPComm, mROSpec)
         Dim ROSpecEnabled As Boolean = EnableROSpec(mLLRPComm, mROSpec.ROSpecID)
         ' The return value reflects only StartROSpec.
@@ -117,7 +118,7 @@ Partial Public Class LLRPControl
     Protected Function HandleInventoryStart(ByVal IR As InventoryRequest) As Boolean
         Dim ThreadManaged As Boolean = Me.StartThreadOnly()
         mInventoryReq = IR
-        mROSpec = CreateROSpec()
+        mROSpec = BuildROSpec()
         Dim ROSpecAdded As Boolean = AddROSpec(mLLRPComm, mROSpec)
         Return EnableROSpec(mLLRPComm, mROSpec.ROSpecID)
     End Function
@@ -138,15 +139,15 @@ Partial Public Class LLRPControl
                             Dim TRec As TagRecord = Nothing
                             ' Whether the tag is known is decided by TRec below, not by the
                             ' returned flag.
-                            Dim Found As Boolean = mInventoryReq.TagMgr.TryGetTagRecord(Key, TRec)
+                            Dim Found As Boolean = mInventoryReq.TagMgr.TryGetValue(Key, TRec)
                             If TRec IsNot Nothing Then
                                 ' For example, with TagTimeout_ms = 5000, a tag last read 6 s ago
                                 ' gives 6000 > 5000 and is reported. At exactly 5000 it is not.
                                 ' Only TagStat is set here, and DateLastRead is left as it is.
-                                Dim Offset As TimeSpan = DateTime.Now.Subtract(TRec.DateLastRead)
+                                Dim Offset As TimeSpan = DateTime.Now.Subtract(TRec.LastSeen)
                                 If Offset.TotalMilliseconds > mInventoryReq.TagTimeout_ms Then
                                     'Inventory Read
-                                    Dim Handler As InventoryTagReadDelegate = _inventoryTagReadHandler
+                                    Dim Handler As InventoryTagReadDelegate = InventoryTagReadEvent
                                     ' The handler is copied to a local first, so the null check
                                     ' and the call use the same delegate.
                                     If Handler IsNot Nothing Then
@@ -154,21 +155,21 @@ Partial Public Class LLRPControl
                                     End If
                                 End If
                                 'Record when we've seen it
-                                TRec.TagStat = TagRecord.TagStatus.Online
+                                TRec.Status = TagRecord.TagStatus.Read
                             Else
                                 ' A tag seen for the first time is added to the manager and is
                                 ' always reported.
                                 TRec = New TagRecord(Key)
-                                mInventoryReq.TagMgr.Update(TRec)
+                                mInventoryReq.TagMgr.UpsertTagRecord(TRec)
 
-                                Dim Handler As InventoryTagReadDelegate = _inventoryTagReadHandler
+                                Dim Handler As InventoryTagReadDelegate = InventoryTagReadEvent
                                 If Handler IsNot Nothing Then
                                     Handler.Invoke(Me, Tag)
                                 End If
                             End If
                         Else 'No Tag Manager
                             ' Without a tag manager, every tag in every batch is reported.
-                            Dim Handler As InventoryTagReadDelegate = _inventoryTagReadHandler
+                            Dim Handler As InventoryTagReadDelegate = InventoryTagReadEvent
                             If Handler IsNot Nothing Then
                                 Handler.Invoke(Me, Tag)
                             End If
@@ -191,7 +192,7 @@ Partial Public Class LLRPControl
         mTagToKill = KillTagReq.TagToKill
 
         'create the roSpec for the tag write
-        mROSpec = CreateROSpec(1 * &HFFFFFFFFL)
+        mROSpec = BuildROSpec(1 * &HFFFFFFFFL)
         ' Unlike HandleWriteTagRequest, the thread is started only after the null check.
         Dim ThreadManaged As Boolean = Me.StartThreadOnly()
         If AddROSpec(mLLRPComm, mROSpec) = False Then Return False
@@ -199,7 +200,7 @@ Partial Public Class LLRPControl
 
         ' The AccessSpec is bound to mROSpec.ROSpecID, so it can only be created once the ROSpec
         ' has been added. The ID given here must be the same one enabled below.
-        mAccessSpec = CreateAccessSpec(mTagToKill, &H4000000L, CType(0, UShort), mROSpec.ROSpecID)
+        mAccessSpec = BuildKillAccessSpec(mTagToKill, &H4000000L, CType(0, UShort), mROSpec.ROSpecID)
         If AddAccessSpec(mLLRPComm, mAccessSpec) = False Then Return False
         If EnableAccessSpec(mLLRPComm, &H4000000L) = False Then Return False
 
@@ -213,19 +214,19 @@ Partial Public Class LLRPControl
         ' checked first, so a failed write reports its own result and the kill result is not
         ' examined.
         If EPCTag Is Nothing Then
-            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.KillTagError, "Invalid EPC Tag in ROReport"))
+            mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagKillFailed, "Invalid EPC Tag in ROReport"))
         Else
             If WriteOpSpecResult.Result = C1G2WriteOpSpecResult.Results.Success Then
                 If KillOpSpecResult.Result = C1G2KillOpSpecResult.Results.Success Then
                     'Complete!
-                    mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.KillTagComplete, EPCTag))
+                    mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagKilled, EPCTag))
                 Else
                     'Warning!
-                    mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.KillTagError, KillOpSpecResult.Result.ToString()))
+                    mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagKillFailed, KillOpSpecResult.Result.ToString()))
                 End If
             Else
                 'Warning!
-                mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.KillTagError, WriteOpSpecResult.Result.ToString()))
+                mEventQueue.Enqueue(New CtrlEvent(CtrlEventId.TagKillFailed, WriteOpSpecResult.Result.ToString()))
             End If
         End If
 
@@ -347,11 +348,11 @@ Partial Public Class LLRPControl
     End Class
     Public Class FinishActivity
         Public IsWrite As Boolean = False
-        Public TagObs As NorthernApex.CabineTRACK.Primewood.TagObservation
+        Public TagObs As RenleTro.CabineTRACK.Lordezo.TagObservation
         Public RSSI As SByte
 
         Public Sub New()
-            TagObs = New NorthernApex.CabineTRACK.Primewood.TagObservation
+            TagObs = New RenleTro.CabineTRACK.Lordezo.TagObservation
         End Sub
         ''' <summary>
         ''' IsWrite is not copied, so a copy starts with the default False.
@@ -379,6 +380,7 @@ Partial Public Class LLRPControl
         Protected mStartReadTime As DateTime
         Protected mTotalElapsedTimes As Double = 0
         Protected mNumReads As Int32 = 0
+        Public LastError As Exception
 
 #Region "Properties"
         Public ReadOnly Property AntennaId() As Int32

@@ -1,15 +1,15 @@
 Imports System.Threading
-Imports NorthernApex
-Imports NorthernApex.Logger
-Imports NorthernApex.RFID.EPCglobal
-Imports NorthernApex.RFID.EPCglobal.LLRP
-Imports NorthernApex.RFID.EPCglobal.TDS
-Imports NorthernApex.Threading
-Imports NorthernApex.Utility
-Imports NorthernApex.RFID
+Imports RenleTro
+Imports RenleTro.Logger
+Imports RenleTro.RFID.EPCglobal
+Imports RenleTro.RFID.EPCglobal.LLRP
+Imports RenleTro.RFID.EPCglobal.TDS
+Imports RenleTro.Threading
+Imports RenleTro.Utility
+Imports RenleTro.RFID
 
 Partial Public Class LLRPControl
-    Inherits NorthernApex.Threading.ThreadManager
+    Inherits RenleTro.Threading.ThreadManager
     Public Event ConnectionStatusChanged As ConnectionStatusChangedDelegate
     Public Event FinishAction As FinishActivityDelegate
     Public Event RFIDTagRead As RFIDTagReadDelegate
@@ -159,7 +159,7 @@ Partial Public Class LLRPControl
             If AntennaControl Is Nothing Then
                 Return Nothing
             Else
-                Return New AntennaStatus(AntennaControl.CurrentMode, AntennaControl.Success, AntennaControl.FinishInfo)
+                Return New AntennaStatus(AntennaControl.IsValid, AntennaControl.IsEnabled, AntennaControl.TxPower_dBm)
             End If
         Else
             Return Nothing
@@ -176,7 +176,7 @@ Partial Public Class LLRPControl
     ''' </summary>
     Public Sub ReadTag(Timeout_ms As UInt16)
         Dim ReadTagRequest As ReadTagRequest = New ReadTagRequest(Timeout_ms)
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.EVT_READ_TAG, ReadTagRequest))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.ReadTag, ReadTagRequest))
     End Sub
 
     ''' <summary>
@@ -200,18 +200,18 @@ Partial Public Class LLRPControl
     End Function
 
     Public Sub StopReadTag()
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.EVT_STOP_READ_TAG))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.CancelReadTag))
     End Sub
 
     Public Sub StartReadTag(TimeOut_ms As Integer)
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.EVT_START_READ_TAG))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.ReadTagStart))
     End Sub
 #End Region
 
 #Region "Inventory"
     Public Sub StartInventory(TagTimeout_ms As Integer)
         Dim InventoryTagRequest As InventoryRequest = New InventoryRequest(TagTimeout_ms)
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.EVT_INVENTORY_TAGS, InventoryTagRequest))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.InventoryStart, InventoryTagRequest))
     End Sub
 
     Public Function StopInventoryWithWait(Timeout_ms As Integer) As Boolean
@@ -231,7 +231,7 @@ Partial Public Class LLRPControl
     End Function
 
     Public Sub StopInventory()
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.EVT_STOP_INVENTORY_TAGS))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.InventoryStop))
     End Sub
 #End Region
 
@@ -258,7 +258,7 @@ Partial Public Class LLRPControl
     Protected mRxSensitivityList As ReceiveSensitivityTable = New ReceiveSensitivityTable()
     Protected mROSpec As ROSpec
     Protected mEventQueue As BlockingQueue(Of CtrlEvent)
-    Protected mCurrentState As CtrlState = CtrlState.DEINIT
+    Protected mCurrentState As CtrlState = CtrlState.Stopped
     Protected mTxPower_dBm As Double = DEFAULT_TX_POWER_DBM
     Protected mRxSensitivity_dBm As Integer = DEFAULT_RX_SENSITIVITY_DBM
     ''' <summary>
@@ -280,5 +280,110 @@ Partial Public Class LLRPControl
     Protected mKillTagStopped As AutoResetEvent
 
     Protected Const ThreadSleep As Integer = 250
+
+    Protected Const DEFAULT_NOT_CONNECTED As Boolean = False
+    Protected Const DEFAULT_TX_POWER_DBM As Double = 28
+    Protected Const DEFAULT_RX_SENSITIVITY_DBM As Integer = -70
+    Protected Const ANTENNA_ID_MIN As Integer = 1
+    Protected Const DEFAULT_TAG_PROCESS_TIMEOUT_MS As UInt16 = 5000
+    Protected mSet As CabTrackSettings = CabTrackSettings.Default
+
+    Protected Function ConfigureReader() As Boolean
+        Return InitDevice()
+    End Function
+
+    Protected Function NET_SET_RF_TRANSMIT() As Boolean
+        Return SetReaderConfiguration()
+    End Function
+
+    Protected Function NET_GET_ALL_READER_CONFIG() As Boolean
+        Dim Params As List(Of Parameter) = Nothing
+        Return mLLRPComm.GetReaderConfig(GetReaderConfigRequestedData.All, Params, 0US, 0US, 0US)
+    End Function
+
+    Protected Function NET_ADD_ROSPEC() As Boolean
+        mROSpec = BuildROSpec()
+        Return AddROSpec(mLLRPComm, mROSpec)
+    End Function
+
+    Protected Shared Function AddROSpec(Comm As LLRPComm, Spec As ROSpec) As Boolean
+        Return Comm.AddROSpec(Spec)
+    End Function
+
+    ' Adds the ROSpec to the reader, then enables it.
+    Protected Shared Function EnableROSpec(Comm As LLRPComm, Spec As ROSpec) As Boolean
+        Return Comm.AddROSpec(Spec) AndAlso Comm.EnableROSpec(Spec.ROSpecID)
+    End Function
+
+    Protected Shared Function EnableROSpec(Comm As LLRPComm, ROSpecId As UInt32) As Boolean
+        Return Comm.EnableROSpec(ROSpecId)
+    End Function
+
+    Protected Shared Function StartROSpec(Comm As LLRPComm, ROSpecId As UInt32) As Boolean
+        Return Comm.StartROSpec(ROSpecId)
+    End Function
+
+    Protected Shared Function AddAccessSpec(Comm As LLRPComm, Spec As AccessSpec) As Boolean
+        Return Comm.AddAccessSpec(Spec)
+    End Function
+
+    Protected Shared Function EnableAccessSpec(Comm As LLRPComm, AccessSpecId As UInt32) As Boolean
+        Return Comm.EnableAccessSpec(AccessSpecId)
+    End Function
+
+    Protected Shared Sub BlockingEnqueue(Queue As BlockingQueue(Of CtrlEvent), NewEvent As CtrlEvent)
+        Queue.Enqueue(NewEvent)
+    End Sub
+
+    Protected Function IsInventoryRunning() As Boolean
+        Return mCurrentState = CtrlState.Inventory
+    End Function
+
+    ' Each stop takes the specs off the reader, then signals that it stopped.
+    Protected Function ReadTagStop(ReadTagReq As ReadTagRequest) As Boolean
+        DeleteAllSpecs()
+        Return HandleCancelReadTagRequest(ReadTagReq)
+    End Function
+
+    Protected Function KillTagStop(KillTagReq As KillTagRequest) As Boolean
+        DeleteAllSpecs()
+        Return HandleCancelKillTagRequest(KillTagReq)
+    End Function
+
+    Protected Sub GetInventoryStopPreHandling()
+        DeleteAllSpecs()
+        HandleInventoryStop()
+    End Sub
+
+    Protected Sub WriteTagStopPreHandling()
+        DeleteAllSpecs()
+        mAccessSpec = Nothing
+        HandleRecodeTagStop()
+    End Sub
+
+    ' Hands a report's tags on by state. While writing or killing, tags carrying operation results go to the
+    ' response handlers, and a write with no AccessSpec yet hands the tags read to HandleWriteTagRead.
+    Protected Sub TagReadDataPreHandling(Reports As List(Of TagReportData))
+        Dim Tags As List(Of EPCEncoding) = Reports.Select(Function(r) r.EPC).ToList()
+        Select Case mCurrentState
+            Case CtrlState.Inventory
+                HandleInventory(Tags)
+            Case CtrlState.ReadingTag
+                BlockingEnqueue(mEventQueue, New CtrlEvent(CtrlEventId.TagsRead, Tags))
+            Case CtrlState.WritingTag, CtrlState.RewritingTag
+                For Each r As TagReportData In Reports
+                    For Each Result As C1G2WriteOpSpecResult In r.AccessCommandOpSpecResult.OfType(Of C1G2WriteOpSpecResult)()
+                        HandleWriteTagResponse(r.EPC, Result)
+                    Next
+                Next
+                If mAccessSpec Is Nothing Then HandleWriteTagRead(Tags)
+            Case CtrlState.KillingTag
+                For Each r As TagReportData In Reports
+                    Dim W As C1G2WriteOpSpecResult = r.AccessCommandOpSpecResult.OfType(Of C1G2WriteOpSpecResult)().FirstOrDefault()
+                    Dim K As C1G2KillOpSpecResult = r.AccessCommandOpSpecResult.OfType(Of C1G2KillOpSpecResult)().FirstOrDefault()
+                    If W IsNot Nothing AndAlso K IsNot Nothing Then HandleKillTagResponse(r.EPC, W, K)
+                Next
+        End Select
+    End Sub
 
 End Class

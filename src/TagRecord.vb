@@ -135,6 +135,19 @@ Public Class TagRecord
       End Get
    End Property
 
+   ' The tag as read (its identity), and the tag it is recoded to.
+   Public ReadOnly Property ToPureIdentityEPC() As CALVENEX96
+      Get
+         Return _OriginalTag
+      End Get
+   End Property
+
+   Public ReadOnly Property ToEPC() As CALVENEX96
+      Get
+         Return _NewTag
+      End Get
+   End Property
+
    Public Property AccessSpecId() As UInteger
       Get
          Return _accessSpecId

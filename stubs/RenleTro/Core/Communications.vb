@@ -38,6 +38,7 @@ Namespace RenleTro.Communications
             Try
                 Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes(data)
                 s.Write(bytes, 0, bytes.Length)
+                s.Flush()
                 Return True
             Catch ex As Exception
                 Logger.Log(Logger.LogLevel.Warning, "Send to {0} failed: {1}", Me, ex.Message)
@@ -100,17 +101,26 @@ Namespace RenleTro.Communications
     Public Class SerialConnection
         Inherits ByteStreamIO
         Private ReadOnly mPort As IO.Ports.SerialPort
+        Private mDevice As IO.FileStream
 
         Public Sub New(PortName As String, BaudRate As Integer, Parity As IO.Ports.Parity, DataBits As Integer, StopBits As IO.Ports.StopBits, Handshake As IO.Ports.Handshake)
             mPort = New IO.Ports.SerialPort(PortName, BaudRate, Parity, DataBits, StopBits) With {.Handshake = Handshake, .ReadTimeout = 200}
         End Sub
 
+        ' Mono cannot open a Linux pseudo-terminal as a SerialPort (its DTR ioctl is refused); such a
+        ' device is then read and written as an unbuffered file.
         Protected Overrides Function OpenStream() As IO.Stream
-            mPort.Open()
-            Return mPort.BaseStream
+            Try
+                mPort.Open()
+                Return mPort.BaseStream
+            Catch ex As IO.IOException
+                mDevice = New IO.FileStream(mPort.PortName, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
+                Return mDevice
+            End Try
         End Function
 
         Protected Overrides Sub CloseLink()
+            If mDevice IsNot Nothing Then mDevice.Close() : mDevice = Nothing
             mPort.Close()
         End Sub
 
