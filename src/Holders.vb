@@ -690,7 +690,7 @@ Namespace Global.Holders
         Friend Shared ReadOnly Invoke As Func(Of FormValidator, Control, Boolean) = Function(validator, ctrl) validator.Validate(ctrl)
     End Class
     Friend NotInheritable Class InternalHolder003
-        Friend Shared ReadOnly Invoke As Action = Sub() RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Informational, "{0} started", Global.CabineTRACK_Printer_Portal.My.Application.Info.ProductName)
+        Friend Shared ReadOnly Invoke As Action = Sub() RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Informational, "{0} started", Global.CabineTRACK_Printer_Portal.My.Application.Info.AssemblyName)
     End Class
     Friend NotInheritable Class LogLevelHolder
         Friend Shared ReadOnly Invoke As Func(Of RenleTro.Logger.LogLevel, Integer) = Function(level) CInt(level)
