@@ -5,6 +5,18 @@ Imports System.Reflection
 ''' What the tests share: the program's settings, its private members, the stand-ins of stubs/ and the
 ''' message loop.
 ''' </summary>
+''' <summary>
+''' The program saves its settings (the tag manager, the options dialog); each run keeps that file in a
+''' folder of its own instead of the user's.
+''' </summary>
+<SetUpFixture>
+Public Class TestRun
+    <OneTimeSetUp>
+    Public Sub KeepSettingsFileInThisRun()
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", IO.Path.Combine(IO.Path.GetTempPath(), "portal-tests-" & Process.GetCurrentProcess().Id.ToString()))
+    End Sub
+End Class
+
 Public Module Support
     Public ReadOnly Program As Assembly = GetType(CabineTRACK_Printer_Portal.frmMain).Assembly
     Public ReadOnly RepoRoot As String = IO.Path.GetFullPath(IO.Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
@@ -23,7 +35,6 @@ Public Module Support
         s("SettingsUpgraded") = True
         s("HostIPAddress") = "127.0.0.1"
         s("ReaderIPAdrs") = "127.0.0.1"
-        s("Zebra_Com") = "127.0.0.1"
         s("HostDBConnectionString") = "Data Source=127.0.0.1,1433;User Id=stationuser;Password=secret;"
     End Sub
 

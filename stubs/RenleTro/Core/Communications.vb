@@ -31,9 +31,16 @@ Namespace RenleTro.Communications
             Return mStream IsNot Nothing
         End Function
 
+        ' The stream that SendData writes to (the link's stream unless a link writes through its own).
+        Protected Overridable ReadOnly Property Output As IO.Stream
+            Get
+                Return mStream
+            End Get
+        End Property
+
         ' ASCII; an empty string sends nothing.
         Public Function SendData(data As String) As Boolean
-            Dim s As IO.Stream = mStream
+            Dim s As IO.Stream = If(mStream Is Nothing, Nothing, Output)
             If s Is Nothing Then Return False
             Try
                 Dim bytes() As Byte = Text.Encoding.ASCII.GetBytes(data)
@@ -101,26 +108,35 @@ Namespace RenleTro.Communications
     Public Class SerialConnection
         Inherits ByteStreamIO
         Private ReadOnly mPort As IO.Ports.SerialPort
-        Private mDevice As IO.FileStream
+        Private mDevice, mWriter As IO.FileStream
 
         Public Sub New(PortName As String, BaudRate As Integer, Parity As IO.Ports.Parity, DataBits As Integer, StopBits As IO.Ports.StopBits, Handshake As IO.Ports.Handshake)
             mPort = New IO.Ports.SerialPort(PortName, BaudRate, Parity, DataBits, StopBits) With {.Handshake = Handshake, .ReadTimeout = 200}
         End Sub
 
         ' Mono cannot open a Linux pseudo-terminal as a SerialPort (its DTR ioctl is refused); such a
-        ' device is then read and written as an unbuffered file.
+        ' device is then opened as two files, one read and one written: Mono's FileStream buffers short writes,
+        ' and a read on the same stream would send them a second time.
         Protected Overrides Function OpenStream() As IO.Stream
             Try
                 mPort.Open()
                 Return mPort.BaseStream
             Catch ex As IO.IOException
-                mDevice = New IO.FileStream(mPort.PortName, IO.FileMode.Open, IO.FileAccess.ReadWrite, IO.FileShare.ReadWrite, 1)
+                mDevice = New IO.FileStream(mPort.PortName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite, 1)
+                mWriter = New IO.FileStream(mPort.PortName, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite, 1)
                 Return mDevice
             End Try
         End Function
 
+        Protected Overrides ReadOnly Property Output As IO.Stream
+            Get
+                Return If(mWriter, MyBase.Output)
+            End Get
+        End Property
+
         Protected Overrides Sub CloseLink()
             If mDevice IsNot Nothing Then mDevice.Close() : mDevice = Nothing
+            If mWriter IsNot Nothing Then mWriter.Close() : mWriter = Nothing
             mPort.Close()
         End Sub
 

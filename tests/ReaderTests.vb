@@ -1,0 +1,50 @@
+Imports CabineTRACK_Printer_Portal
+
+''' <summary>LLRPControl: its link to the reader stand-in, its request queue and its stop waits.</summary>
+<TestFixture>
+Public Class ReaderTests
+    Private Shared Function Queued(c As LLRPControl) As List(Of LLRPControl.CtrlEvent)
+        Return CType(GetField(GetField(c, "mEventQueue"), "mItems"), IEnumerable).Cast(Of LLRPControl.CtrlEvent).ToList()
+    End Function
+
+    <Test>
+    Public Sub ControlLinksToTheReaderAndFailsAtTheConfigureStep()
+        Dim reader As Process = StartStandIn("reader", "ReaderStandIn.exe", 5084, "--tags stubs/reader/tags.txt")
+        Dim c As New LLRPControl("127.0.0.1")
+        Dim lines As New Concurrent.ConcurrentQueue(Of String), statuses As New Concurrent.ConcurrentQueue(Of Boolean), oldStates As New List(Of LLRPControl.CtrlState)
+        AddHandler reader.OutputDataReceived, Sub(s, e) lines.Enqueue(e.Data)
+        AddHandler c.ConnectionStatusChanged, Sub(v) statuses.Enqueue(v)
+        AddHandler c.StateChanged, Sub(s, old) oldStates.Add(old)
+        Dim stopped As Boolean
+        Try
+            c.Start()
+            c.StartInventory(100)
+            Assert.That(PumpUntil(Function() statuses.Count > 0), "a configure attempt ends")
+            Assert.That(c.StopInventoryWithWait(200), [Is].False)
+        Finally
+            stopped = c.Stop(3000)
+            StopStandIn(reader)
+        End Try
+        Assert.That(stopped, "the control thread ends")
+        Assert.That(lines, Has.Member("reader: SET_READER_CONFIG -> OK"))
+        Assert.That(statuses, Has.All.False)
+        Assert.That(oldStates, [Is].EqualTo({LLRPControl.CtrlState.Stopped}), "Stopped to Faulted, never Idle")
+        Assert.That({c.Id, c.NumAntennas.ToString(), CStr(c.IsConnected)}, [Is].EqualTo({"001625000001", "1", "False"}))
+        Assert.That(Queued(c).Select(Function(e) e.EventId),
+                    [Is].EqualTo({LLRPControl.CtrlEventId.InventoryStart, LLRPControl.CtrlEventId.InventoryStop}))
+    End Sub
+
+    <Test>
+    Public Sub RequestsOnlyQueueAndStopWaitsTimeOutWithoutTheControlThread()
+        Dim c As New LLRPControl("127.0.0.1")
+        c.StartInventory(1500)
+        c.ReadTag()
+        Dim waits As Boolean() = {c.StopReadTagWithWait(50), c.StopWriteTagWithWait(50), c.StopKillTagWithWait(50)}
+        Assert.That(waits, Has.All.False)
+        Dim q = Queued(c)
+        Assert.That(q.Select(Function(e) e.EventId), [Is].EqualTo({LLRPControl.CtrlEventId.InventoryStart, LLRPControl.CtrlEventId.ReadTag,
+            LLRPControl.CtrlEventId.CancelReadTag, LLRPControl.CtrlEventId.WriteTagStop, LLRPControl.CtrlEventId.CancelKillTag}))
+        Assert.That(CType(q(0).Data, LLRPControl.InventoryRequest).TagTimeout_ms, [Is].EqualTo(1500))
+        Assert.That(CType(q(1).Data, LLRPControl.ReadTagRequest).DurationTime_ms, [Is].EqualTo(5000))
+    End Sub
+End Class
