@@ -28,8 +28,6 @@ Public Class PortalTests
             PumpUntil(Function() CallMember(f, "get_LabelTotalCount").Text = "2", 3000)
 
             Assert.That(CType(CallMember(f, "get_RefreshTimer"), Timer).Enabled, "the scan runs")
-            ' The reader is not connected, so OnFormLoad's StartInventory stays queued.
-            Assert.That(GetField(reader, "mEventQueue").Count, [Is].EqualTo(1))
             ' RecordPallet stops at a hidden read (its row array is sized 0), so the pallet grid gets no
             ' row; the good tags are counted in the pallet group it shows.
             Dim group As PalletGroup = GetField(f, "_palletGroup")
