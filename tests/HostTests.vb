@@ -9,13 +9,11 @@ Public Class HostTests
 
     ' Starts the host stand-in, keeping its stdout lines from the start.
     Private Sub StartHost()
-        _host = New Process() With {.StartInfo = New ProcessStartInfo("mono", String.Format("""{0}"" {1} --items stubs/host/items.csv",
-            IO.Path.Combine(RepoRoot, "stubs", "host", "bin", "Debug", "net48", "HostStandIn.exe"), Port)) With {
-            .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = RepoRoot}}
-        AddHandler _host.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then SyncLock _out : _out.Add(e.Data) : End SyncLock
-        _host.Start()
-        _host.BeginOutputReadLine()
-        Assert.That(PumpUntil(Function() Received("host stand-in on")), [Is].True)
+        _host = StartStandIn("host", "HostStandIn.exe", Port, Port & " --items stubs/host/items.csv", Sub(l)
+                                                                                                      SyncLock _out
+                                                                                                          _out.Add(l)
+                                                                                                      End SyncLock
+                                                                                                  End Sub)
     End Sub
 
     Private Function Received(ByVal text As String) As Boolean

@@ -7,10 +7,9 @@ Public Class PrinterTests
     <Test>
     Public Sub MainWindowPrinterConnectsAndPrintsLabel()
         Dim port As Integer = FreePort(), pty As String = IO.Path.Combine(IO.Path.GetTempPath(), "zebra" & port)
-        Dim printer As Process = StartStandIn("printer", "PrinterStandIn.exe", port, port.ToString())
-        Dim link As Process = Process.Start("socat", String.Format("pty,raw,echo=0,link={0} tcp:127.0.0.1:{1}", pty, port))
         Dim rx As String = "", reply As String = Nothing, f As frmMain = Nothing
-        AddHandler printer.OutputDataReceived, Sub(s, e) rx &= e.Data & vbLf
+        Dim printer As Process = StartStandIn("printer", "PrinterStandIn.exe", port, port.ToString(), Sub(l) rx &= l & vbLf)
+        Dim link As Process = Process.Start("socat", String.Format("pty,raw,echo=0,link={0} tcp:127.0.0.1:{1}", pty, port))
         Try
             Assert.That(PumpUntil(Function() IO.File.Exists(pty)), [Is].True)
             Settings("Zebra_Com") = pty

@@ -9,10 +9,9 @@ Public Class ReaderTests
 
     <Test>
     Public Sub ControlLinksToTheReaderAndConfiguresIt()
-        Dim reader As Process = StartStandIn("reader", "ReaderStandIn.exe", 5084, "--tags stubs/reader/tags.txt")
-        Dim c As New LLRPControl("127.0.0.1")
         Dim lines As New Concurrent.ConcurrentQueue(Of String), statuses As New Concurrent.ConcurrentQueue(Of Boolean)
-        AddHandler reader.OutputDataReceived, Sub(s, e) lines.Enqueue(e.Data)
+        Dim reader As Process = StartStandIn("reader", "ReaderStandIn.exe", 5084, "--tags stubs/reader/tags.txt", AddressOf lines.Enqueue)
+        Dim c As New LLRPControl("127.0.0.1")
         AddHandler c.ConnectionStatusChanged, Sub(v) statuses.Enqueue(v)
         Dim stopped As Boolean
         Try
@@ -24,7 +23,7 @@ Public Class ReaderTests
         End Try
         Assert.That(stopped, "the control thread ends")
         ' The configuration steps of InitDevice, in their order, up to the one whose result is a hidden read.
-        Assert.That(lines.Where(Function(l) l IsNot Nothing AndAlso l.Contains(" -> ")).Take(4).Select(Function(l) l.Split(" "c)(1)),
+        Assert.That(lines.Where(Function(l) l.Contains(" -> ")).Take(4).Select(Function(l) l.Split(" "c)(1)),
                     [Is].EqualTo({"GET_READER_CONFIG", "GET_READER_CAPABILITIES", "IMPINJ_ENABLE_EXTENSIONS", "SET_READER_CONFIG"}))
         Assert.That({c.Id, c.NumAntennas.ToString()}, [Is].EqualTo({"001625000001", "1"}))
     End Sub

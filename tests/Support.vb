@@ -93,11 +93,14 @@ Public Module Support
         Return True
     End Function
 
-    ''' <summary>Starts a stand-in of stubs/ and waits until it listens on its port.</summary>
-    Public Function StartStandIn(ByVal folder As String, ByVal exe As String, ByVal port As Integer, ByVal args As String) As Process
+    ''' <summary>Starts a stand-in of stubs/, handing each line it prints to output, and waits until it listens on
+    ''' its port.</summary>
+    Public Function StartStandIn(ByVal folder As String, ByVal exe As String, ByVal port As Integer, ByVal args As String, Optional ByVal output As Action(Of String) = Nothing) As Process
         Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" {1}", IO.Path.Combine(RepoRoot, "stubs", folder, "bin", "Debug", "net48", exe), args)) With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .WorkingDirectory = RepoRoot}
-        Dim p As Process = Process.Start(info)
+        Dim p As New Process() With {.StartInfo = info}
+        If output IsNot Nothing Then AddHandler p.OutputDataReceived, Sub(s, e) If e.Data IsNot Nothing Then output(e.Data)
+        p.Start()
         p.BeginOutputReadLine()
         Dim until As DateTime = DateTime.Now.AddSeconds(20)
         Do
