@@ -209,7 +209,7 @@ Namespace Global.Holders
         Friend Shared ReadOnly Invoke As Func(Of String, Object, String) = Function(format, arg) String.Format(format, arg)
     End Class
     Friend NotInheritable Class InstanceHolder1332
-        Friend Shared ReadOnly Execute As Func(Of String, Object, String) = Function(format, arg) String.Format(format, arg)
+        Friend Shared ReadOnly Execute As Func(Of String, Object, String) = InternalHolder014.Invoke
     End Class
     Friend NotInheritable Class InstanceHolder98
         Friend Shared ReadOnly Execute As Func(Of String, Object, Object, String) = Function(format, arg0, arg1) String.Format(format, arg0, arg1)
@@ -346,7 +346,7 @@ Namespace Global.Holders
         Friend Shared ReadOnly Invoke As Action(Of TextBox, String) = Apply
     End Class
     Friend NotInheritable Class InstanceHolder72
-        Friend Shared ReadOnly Invoke As Action(Of DevExpress.XtraEditors.LabelControl, String) = Sub(label, text) label.Text = text
+        Friend Shared ReadOnly Invoke As Action(Of Control, String) = SharedHolder060.Apply
     End Class
     Friend NotInheritable Class ReadOnlyToggler
         Friend Shared ReadOnly Apply As Action(Of TextBox, Boolean) = Sub(box, value) box.ReadOnly = value
@@ -493,7 +493,7 @@ Namespace Global.Holders
         Friend Shared ReadOnly Invoke As Action(Of DataGridViewCell, Object) = Sub(cell, value) cell.Value = value
     End Class
     Friend NotInheritable Class InstanceHolder101
-        Friend Shared ReadOnly Invoke As Action(Of Control) = Sub(ctrl) ctrl.Refresh()
+        Friend Shared ReadOnly Invoke As Action(Of Control) = StaticHolder100.Apply
     End Class
     Friend NotInheritable Class InstanceHolder35
         Friend Shared ReadOnly Invoke As Func(Of SortedList(Of String, Integer), String, Boolean) = Function(counts, key) counts.ContainsKey(key)
