@@ -24,7 +24,6 @@ Partial Public Class frmMain
 #End Region
 
     Private _app As My.MyApplication = My.Application
-    Private _portalRunState As PortalRunState
 
     ''' <summary>
     ''' Item numbers are entered or scanned as text; surrounding blanks and line ends are dropped.

@@ -125,7 +125,6 @@ Partial Public Class frmMain
 
 	Protected Overloads Sub ChangePortalState(ByVal NewState As PortalRunState)
 		Try
-			_portalRunState = NewState
 			EnableControlBasedOnRunState(Me, IsLlrpReady)
 		Catch ex As Exception
 			Log.Write(LogLevel.Error, "ChangePortalState() - Exception: {0}", ex)
