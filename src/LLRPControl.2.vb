@@ -221,7 +221,7 @@ Partial Public Class LLRPControl
 
             Case CtrlEventId.ReadTagStart
                 Me.SetState(CtrlState.ReadingTag)
-                HandleReadTagStart()
+                HandleReadTagStart(TryCast(NextEvent.Data, ReadTagRequest))
             Case CtrlEventId.TagsRead
                 RaiseEvent TagsRead(Me, TryCast(NextEvent.Data, List(Of EPCEncoding)))
 

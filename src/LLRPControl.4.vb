@@ -38,7 +38,7 @@ Partial Public Class LLRPControl
 
         'Configure Antenna
         Dim AntConfig As AntennaConfiguration = NewAntennaConfiguration(CUShort(ResourceBlob.ReadInt(10264)))
-        AntConfig.RFReceiver.ReceiverSensitivity = NewReceiveSensitivityValue(CUShort(ResourceBlob.ReadInt(10268)))
+        AntConfig.RFReceiver.ReceiverSensitivity = NewReceiveSensitivityValue(RxSensitivityIndex)
         ' The transmit power index comes from mTxPower_dBm snapped to the nearest entry of
         ' mTxPowerList.
         AntConfig.RFTransmitter.SetAsTransmitPowerIndex(CUShort(ResourceBlob.ReadInt(10272)), CUShort(ResourceBlob.ReadInt(10276)), TxPowerIndex)

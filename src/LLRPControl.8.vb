@@ -81,9 +81,9 @@ Partial Public Class LLRPControl
     ''' This prepares and enables the ROSpec without starting it. Only the enable result is
     ''' returned.
     ''' </summary>
-    Protected Function HandleReadTagStart() As Boolean
+    Protected Function HandleReadTagStart(ByVal ReadTagReq As ReadTagRequest) As Boolean
         Dim ThreadManaged As Boolean = Me.StartThreadOnly()
-        mROSpec = BuildROSpec()
+        mROSpec = BuildROSpec(ReadTagReq.DurationTime_ms)
         Dim ROSpecAdded As Boolean = AddROSpec(mLLRPComm, mROSpec)
         Return EnableROSpec(mLLRPComm, mROSpec.ROSpecID)
     End Function

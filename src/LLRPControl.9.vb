@@ -223,6 +223,8 @@ Partial Public Class LLRPControl
             Me.NewItemNumber = NewValue.NewItemNumber
             Me.NewProcessCode = NewValue.NewProcessCode
             Me.NumberTagsToRecode = NewValue.NumberTagsToRecode
+            ' Create thread event
+            mRecodeCompleteEvent = New ManualResetEvent(ResourceBlob.GetConstant(12124) <> 0)
         End Sub
         Public Sub SetComplete()
             mRecodeCompleteEvent.Set()

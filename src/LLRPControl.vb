@@ -204,7 +204,8 @@ Partial Public Class LLRPControl
     End Sub
 
     Public Sub StartReadTag(TimeOut_ms As Integer)
-        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.ReadTagStart))
+        Dim ReadTagRequest As ReadTagRequest = New ReadTagRequest(CUInt(TimeOut_ms))
+        mEventQueue.PushBack(New CtrlEvent(CtrlEventId.ReadTagStart, ReadTagRequest))
     End Sub
 #End Region
 

@@ -25,6 +25,8 @@ Public Class ReaderTests
         ' The configuration steps of InitDevice, in their order, up to the one whose result is a hidden read.
         Assert.That(lines.Where(Function(l) l.Contains(" -> ")).Take(4).Select(Function(l) l.Split(" "c)(1)),
                     [Is].EqualTo({"GET_READER_CONFIG", "GET_READER_CAPABILITIES", "IMPINJ_ENABLE_EXTENSIONS", "SET_READER_CONFIG"}))
+        ' The default -70 dBm is the second entry of the stand-in's sensitivity table (-80, -70, ...).
+        Assert.That(lines.First(Function(l) l.Contains("SET_READER_CONFIG")), [Does].Contain("sensitivity=2 "))
         Assert.That({c.Id, c.NumAntennas.ToString()}, [Is].EqualTo({"001625000001", "1"}))
     End Sub
 
@@ -33,12 +35,18 @@ Public Class ReaderTests
         Dim c As New LLRPControl("127.0.0.1")
         c.StartInventory(1500)
         c.ReadTag()
+        c.StartReadTag(2500)
         Dim waits As Boolean() = {c.StopReadTagWithWait(50), c.StopWriteTagWithWait(50), c.StopKillTagWithWait(50)}
         Assert.That(waits, Has.All.False)
         Dim q = Queued(c)
         Assert.That(q.Select(Function(e) e.EventId), [Is].EqualTo({LLRPControl.CtrlEventId.InventoryStart, LLRPControl.CtrlEventId.ReadTag,
-            LLRPControl.CtrlEventId.CancelReadTag, LLRPControl.CtrlEventId.WriteTagStop, LLRPControl.CtrlEventId.CancelKillTag}))
+            LLRPControl.CtrlEventId.ReadTagStart, LLRPControl.CtrlEventId.CancelReadTag, LLRPControl.CtrlEventId.WriteTagStop, LLRPControl.CtrlEventId.CancelKillTag}))
         Assert.That(CType(q(0).Data, LLRPControl.InventoryRequest).TagTimeout_ms, [Is].EqualTo(1500))
         Assert.That(CType(q(1).Data, LLRPControl.ReadTagRequest).DurationTime_ms, [Is].EqualTo(5000))
+        Assert.That(CType(q(2).Data, LLRPControl.ReadTagRequest).DurationTime_ms, [Is].EqualTo(2500))
+        ' A request copied from another one can be completed and waited on.
+        Dim copy As New LLRPControl.RecodeTagRequest(New LLRPControl.RecodeTagRequest(0, "1001", "1002", RenleTro.CabineTRACK.CALVENEX.CALVENEX96.ProcessCodes.Stained, 1))
+        copy.SetComplete()
+        Assert.That(copy.WaitForComplete(0), [Is].True)
     End Sub
 End Class

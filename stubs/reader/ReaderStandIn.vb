@@ -1,7 +1,7 @@
 ' Stands in for the RFID reader device. Usage: mono ReaderStandIn.exe [--port 5084] --tags tags.txt (24-hex EPCs, one a line).
 ' Listens on 127.0.0.1, one link at a time, text lines. Each request gets one reply, "OK [key=value ...]" or "ERR code text":
 '   GET_READER_CONFIG ... -> OK id=<MAC>      GET_READER_CAPABILITIES ... -> OK maker= model= firmware= antennas= power=<cdBm,...> sensitivity=<dBm,...>
-'   SET_READER_CONFIG | IMPINJ_ENABLE_EXTENSIONS | KEEPALIVE | RESET (deletes every spec)
+'   SET_READER_CONFIG [antenna=<id> power=<index> sensitivity=<index>] ... | IMPINJ_ENABLE_EXTENSIONS | KEEPALIVE | RESET (deletes every spec)
 '   ADD_ROSPEC <id> <startTrigger 1=immediate> <duration_ms 0=none>   ENABLE_ROSPEC|START_ROSPEC|DELETE_ROSPEC <id, 0 = all>
 '   ADD_ACCESSSPEC <id> <roSpecId 0=any> <antenna> <operations 0=unlimited> <EPC|*> [W:<opSpecId>:<bank>:<wordPtr>:<hex,...>] [K:<opSpecId>:<password>]
 '   ENABLE_ACCESSSPEC|DELETE_ACCESSSPEC <id, 0 = all>

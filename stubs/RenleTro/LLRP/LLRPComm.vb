@@ -104,9 +104,13 @@ Namespace RenleTro.RFID.EPCglobal.LLRP
             Return reply.Split({" "c}, StringSplitOptions.RemoveEmptyEntries).Skip(1).Select(Function(w) w.Split({"="c}, 2)).ToDictionary(Function(kv) kv(0), Function(kv) kv(1))
         End Function
 
-        ' Sends a message by its LLRP name; rsp is its *_RESPONSE on OK, err an ERROR_MESSAGE on ERR, both Nothing on no reply.
+        ' Sends a message by its LLRP name (SET_READER_CONFIG with each antenna's power and sensitivity indexes); rsp is its
+        ' *_RESPONSE on OK, err an ERROR_MESSAGE on ERR, both Nothing on no reply.
         Public Sub SendMessage(Of T As Message)(Msg As Message, ByRef rsp As T, ByRef err As ERROR_MESSAGE)
-            Dim reply As String = Request(Msg.GetType().Name)
+            Dim words As New List(Of Object) From {Msg.GetType().Name}
+            If TypeOf Msg Is SET_READER_CONFIG Then words.AddRange(DirectCast(Msg, SET_READER_CONFIG).SubParameters.OfType(Of AntennaConfiguration)().Select(
+                Function(a) String.Format("antenna={0} power={1} sensitivity={2}", a.AntennaID, a.RFTransmitter.TransmitPower, a.RFReceiver.ReceiverSensitivity)))
+            Dim reply As String = Request(words.ToArray())
             If reply Is Nothing Then Return
             Dim w() As String = reply.Split({" "c}, 3)
             Dim status As New LLRPStatus With {.StatusCode = CType(If(w(0) = "OK", 0, CInt(w(1))), StatusCode), .ErrorDescription = If(w.Length > 2, w(2), "")}
