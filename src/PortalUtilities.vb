@@ -208,6 +208,8 @@ Public Class PalletGroup
     ' caller passed in.
     ItemCode = Nothing
     If ValidateTag(Tag, True) Then
+      ' A tag already in the good or bad list is shown again but not added again.
+      If ContainsTag(NewTag.EncodingData_HexStr) Then Return True
       mTagList.Add(Tag.CALVENEXTag.EncodingData_HexStr)
       ItemCode = Tag.CALVENEXTag.TagDetail
 

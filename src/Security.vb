@@ -97,7 +97,7 @@ Public Module Security
 
         Dim UE As New UnicodeEncoding
         Dim BytePlainText() As Byte = UE.GetBytes(PlainTextString)
-        Dim HMACRIPEMD160Hash As New HMACSHA1(UE.GetBytes(Salt))
+        Dim HMACRIPEMD160Hash As New HMACRIPEMD160(UE.GetBytes(Salt))
         Dim ByteHash() As Byte = HMACRIPEMD160Hash.ComputeHash(BytePlainText)
         Dim sRes As String = Convert.ToBase64String(ByteHash)
         Return sRes

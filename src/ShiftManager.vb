@@ -199,28 +199,31 @@ Public Class ShiftManager
             End If
         End SyncLock
 
-        'Check to see if the shift has changed.
-        CheckForShiftChange()
+        ' The flag is cleared however the check ends, so a check that throws does not stop later ticks.
+        Try
+            'Check to see if the shift has changed.
+            CheckForShiftChange()
 
-        'Calculate time until next shift change.
-        nextStartTime = (mNextStartShiftDateTime - Now).Duration()
+            'Calculate time until next shift change.
+            nextStartTime = (mNextStartShiftDateTime - Now).Duration()
 
-        ' Polls faster as the change nears. At 45 seconds away it checks every 10 seconds, and at
-        ' 8 seconds away every second.
-        If (nextStartTime.TotalSeconds <= 10) Then
-            'Shift start is less than 10 seconds away, so try again in 1 second.
-            mShiftCheckTimer.Interval = 1000
-        ElseIf (nextStartTime.TotalSeconds <= 60) Then
-            'Shift start is less than 60 seconds away, so try again
-            'in 10 seconds.
-            mShiftCheckTimer.Interval = 10000
-        Else
-            'Shift start is more than 60 seconds away, so try again in 60
-            'seconds.
-            mShiftCheckTimer.Interval = 60000
-        End If
-
-        ' Lets the next tick run.
-        mActive = False
+            ' Polls faster as the change nears. At 45 seconds away it checks every 10 seconds, and at
+            ' 8 seconds away every second.
+            If (nextStartTime.TotalSeconds <= 10) Then
+                'Shift start is less than 10 seconds away, so try again in 1 second.
+                mShiftCheckTimer.Interval = 1000
+            ElseIf (nextStartTime.TotalSeconds <= 60) Then
+                'Shift start is less than 60 seconds away, so try again
+                'in 10 seconds.
+                mShiftCheckTimer.Interval = 10000
+            Else
+                'Shift start is more than 60 seconds away, so try again in 60
+                'seconds.
+                mShiftCheckTimer.Interval = 60000
+            End If
+        Finally
+            ' Lets the next tick run.
+            mActive = False
+        End Try
     End Sub
 End Class

@@ -334,7 +334,7 @@ Partial Public Class frmMain
 
             Logger.LogMessage(Logger.LogLevel.INFO, _ITEM_RECORDS_LOADED, _itemRecords2.Count, objStopwatch.ElapsedMilliseconds)
 
-            e.Result = 1
+            If CInt(e.Result) <> -1 Then e.Result = 1
 
         End If
 

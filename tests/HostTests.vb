@@ -51,13 +51,22 @@ Public Class HostTests
         _restore()
     End Sub
 
+    ' The item base loading worker's result: 1 when the host answered, -1 when it did not.
+    Private Function LoadRecordsResult() As Object
+        Dim e As New ComponentModel.DoWorkEventArgs(Nothing)
+        CallMember(_form, "LoadRecordsWork", New ComponentModel.BackgroundWorker(), e)
+        Return e.Result
+    End Function
+
     <Test>
     Public Sub HostStatusFollowsTheHost()
         StartHost()
         _form = LoadMainWindow()
         Assert.That(Connected(), [Is].True, HostStatus())
+        Assert.That(LoadRecordsResult(), [Is].EqualTo(1))
         StopStandIn(_host)
         Assert.That(PumpUntil(Function() HostStatus() = "Host: Disconnected red"), [Is].True, HostStatus())
+        Assert.That(LoadRecordsResult(), [Is].EqualTo(-1))
     End Sub
 
     <Test>

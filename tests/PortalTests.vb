@@ -52,6 +52,8 @@ Public Class PortalTests
             results.Add(PortalDBTagAnalyzer.AnalyzeEPCValueForItems(g, x, reason, item) & " " & reason & "/" & item)
         Next
         Assert.That(results, [Is].EqualTo({"True /500", "True /500", "False Wrong product/", "False Not Trackpack/", "True /", "True /"}))
+        ' Straight to AddTag, a good or rejected tag judged before is shown again but not counted again.
+        Assert.That({g.AddTag(Tag("500", 1), Nothing, Nothing), g.AddTag(Foreign, Nothing, Nothing)}, [Is].EqualTo({True, True}))
         Assert.That({g.GoodTagCount, g.BadTagCount, g.PalletLineItems("500").Qty}, [Is].EqualTo({1, 2, 1}))
         Assert.That(g.PalletLineItems("500").Description, [Is].EqualTo("Door"))
     End Sub
@@ -82,6 +84,25 @@ Public Class PortalTests
             found.Add(String.Format("{0:dd HH} {1} {2:dd HH} {3}", start, num, nextStart, nextNum))
         Next
         Assert.That(found, [Is].EqualTo({"09 22 1 10 06 2", "10 14 3 10 22 1", "10 22 1 11 06 2"}))
+    End Sub
+
+    <Test>
+    Public Sub ShiftCheckGoesOnAfterAHandlerThrows()
+        Dim m As New ShiftManager(New TimeSpan(22, 0, 0), New TimeSpan(6, 0, 0), New TimeSpan(14, 0, 0))
+        CType(GetField(m, "mShiftCheckTimer"), Timers.Timer).Stop()
+        Dim changes As Integer = 0
+        AddHandler m.OnShiftChange, Sub(s)
+                                        changes += 1
+                                        If changes = 1 Then Throw New InvalidOperationException()
+                                    End Sub
+        For i = 1 To 2
+            GetType(ShiftManager).GetField("mNextStartShiftDateTime", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(m, Date.MinValue)
+            Try
+                CallMember(m, "ShiftCheckTimer_Elapsed", Nothing, Nothing)
+            Catch ex As InvalidOperationException
+            End Try
+        Next
+        Assert.That(changes, [Is].EqualTo(2))
     End Sub
 
     <Test>
