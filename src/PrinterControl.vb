@@ -109,6 +109,14 @@ Public Class PrinterControl
   Protected mBaudRate As Integer
 
   ''' <summary>
+  ''' Printer RS-232 parity, data bits, stop bits and handshake.
+  ''' </summary>
+  Protected mParity As Parity = Parity.None
+  Protected mDataBits As Integer = 8
+  Protected mStopBits As StopBits = StopBits.One
+  Protected mHandshake As Handshake = Handshake.None
+
+  ''' <summary>
   ''' Printer Configuration file path.
   ''' </summary>
   Protected mConfig As ZebraConfig
@@ -223,7 +231,11 @@ Public Class PrinterControl
   Public Function SetCommPort(ByVal PortName As String, ByVal BaudRate As Integer, ByVal Parity As Parity, ByVal DataBits As Integer, ByVal StopBits As StopBits, ByVal Handshake As Handshake) As Boolean
     mPortName = PortName
     mBaudRate = BaudRate
-
+    mParity = Parity
+    mDataBits = DataBits
+    mStopBits = StopBits
+    mHandshake = Handshake
+    Return True
   End Function
 
   ''' <summary>
@@ -367,6 +379,7 @@ Public Class PrinterControl
         Dim sErrorMessage As String = Nothing
         ' Data that is not a String becomes Nothing here.
         Dim bResult As Boolean = ProcessOnePrintJob(TryCast(NextEvent.Data, String), sErrorMessage)
+        SetState(CtrlState.Idle)
         ' Raised once per print event, whether it succeeded or failed. Reply is Nothing when the
         ' send failed.
         RaiseEvent LabelPrinted(Me, bResult, sErrorMessage)
@@ -461,7 +474,7 @@ Public Class PrinterControl
       mPrinter.Disconnect()
     End If
 
-    Return mPrinter.ConnectSerial(PortName, BaudRate, Parity.None, 8, StopBits.One)
+    Return mPrinter.ConnectSerial(PortName, BaudRate, mParity, mDataBits, mStopBits, mHandshake)
   End Function
 
   ''' <summary>

@@ -238,9 +238,9 @@ Public Class ZebraComm
         Return IsConnected()
     End Function
 
-    Public Function ConnectSerial(ComPort As String, BaudRate As Integer, Optional Parity As Parity = Parity.None, Optional DataBits As Integer = 8, Optional StopBits As StopBits = StopBits.One) As Boolean
+    Public Function ConnectSerial(ComPort As String, BaudRate As Integer, Optional Parity As Parity = Parity.None, Optional DataBits As Integer = 8, Optional StopBits As StopBits = StopBits.One, Optional Handshake As Handshake = Handshake.None) As Boolean
         Disconnect()
-        Dim cnx2 As New SerialConnection(ComPort, BaudRate, Parity, DataBits, StopBits, Handshake.None)
+        Dim cnx2 As New SerialConnection(ComPort, BaudRate, Parity, DataBits, StopBits, Handshake)
         Connect(cnx2)
         Return IsConnected()
     End Function
@@ -268,7 +268,9 @@ Public Class ZebraComm
 
         ' Stale records are cleared so that an earlier reply is not taken as the answer to this
         ' command.
-        Rx.Clear()
+        SyncLock Rx
+            Rx.Clear()
+        End SyncLock
         If SendData(Chr(&H1B) & RecordLine & RecordDelimiter) Then
             ReplyData = GetReply()
             Result = ZebraComm.HostIdentificationRecord.TryParse(ReplyData, HostId)
@@ -282,7 +284,9 @@ Public Class ZebraComm
         Dim Result2a As String = Nothing
         Dim Result2b As String = Nothing
         If IsConnected() Then
-            Rx.Clear()
+            SyncLock Rx
+                Rx.Clear()
+            End SyncLock
             If SendData(Chr(&H1B) & "~HS" & vbCrLf) Then
                 Result1 = GetReply()
                 ' The ~HS reply is read as three records, and each later wait happens only if the
@@ -304,7 +308,9 @@ Public Class ZebraComm
         Dim Result As String = Nothing
         If Not IsConnected() Then Throw New InvalidOperationException("~WC [Not Connected]")
         Try
-            Rx.Clear()
+            SyncLock Rx
+                Rx.Clear()
+            End SyncLock
             Dim SendResult As Boolean = SendData(Chr(&H1B) & "~WC")
             Result = GetReply()
         Catch ex As Exception
@@ -331,7 +337,9 @@ Public Class ZebraComm
         Finally
             tmr.Dispose()
         End Try
-        Return Rx.Dequeue()
+        SyncLock Rx
+            Return Rx.Dequeue()
+        End SyncLock
     End Function
 
     Private Sub GetReplyTimeout(c As Object)
@@ -413,8 +421,11 @@ Public Class ZebraComm
     Private Sub Queue_CurrentControlRecord(ByVal value As String)
         ' The queue is capped at 20 records, dropping the oldest. The capacity of 10 given in New
         ' is only the initial size.
-        If Rx.Count >= 20 Then Rx.Dequeue()
-        Rx.Enqueue(value)
+        ' The receive thread adds here while callers clear and take replies, so each access holds the lock.
+        SyncLock Rx
+            If Rx.Count >= 20 Then Rx.Dequeue()
+            Rx.Enqueue(value)
+        End SyncLock
     End Sub
 
     Private Sub Queue_SpecialChar(ByVal value As String)

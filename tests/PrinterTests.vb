@@ -23,10 +23,15 @@ Public Class PrinterTests
             Assert.That(status.BackColor, [Is].EqualTo(Drawing.Color.Green))
 
             FirstLabelPrintedHandler(pc, Sub(s, ok, r) reply = If(ok, r, "failed"))
+            Dim states As New Concurrent.ConcurrentQueue(Of PrinterControl.CtrlState)
+            AddHandler pc.StatusChange, Sub(s, st) states.Enqueue(st)
             pc.SendLabelFormat(String.Format(DoorLabel.TEMPLATE_PRIVOMEX_SUPPLIED, "CB0000000000000000000001", "Door", "12345", "01/02/2024"))
             Assert.That(PumpUntil(Function() reply IsNot Nothing), [Is].True)
             Assert.That(reply, [Is].EqualTo("W"))
             Assert.That(rx, [Does].Contain("^RFW,H,1,14,1^FDCB0000000000000000000001^FS"))
+            ' The printer is idle again once the label is answered.
+            Assert.That(states.Take(2), [Is].EqualTo({PrinterControl.CtrlState.PrintingLabel, PrinterControl.CtrlState.Idle}))
+            Assert.That(pc.SetCommPort(pty), [Is].True)
         Finally
             If f IsNot Nothing Then UnloadMainWindow(f)
             Settings("Zebra_Com") = ""
