@@ -72,7 +72,7 @@ Public Class NumberPad
     End Sub
 
     Private Sub BtnBksp_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles BtnBksp.MouseUp
-        If Data.Length = ResourceBlob.ReadInt(12840) Then
+        If Data.Length <= ResourceBlob.ReadInt(12840) Then
             Data = ""
         Else
             Data = Data.Substring(ResourceBlob.ReadInt(12844), Data.Length - ResourceBlob.ReadInt(12848))

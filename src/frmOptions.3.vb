@@ -49,7 +49,7 @@ Partial Public Class frmOptions
     Private Sub BtnOkClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' When validation fails, DialogResult stays unset and the dialog remains open for
         ' correction.
-        If ValidateInputs() Then
+        If Not ValidateInputs() Then
             SaveSettings()
             Me.DialogResult = DialogResult.OK
         End If
