@@ -262,6 +262,7 @@ Public Class PalletGroup
         End With
       End If
     End If
+    ret = True
     Return ret
   End Function
 
@@ -291,13 +292,17 @@ Public Class PalletGroup
     ret.UserId = Me.UserId
     ret.LocationId = Me.LocationId
     ret.PalletReportHeading = Me.PalletReportHeading
+    ret.ExpectedItemNumber = Me.ExpectedItemNumber
+    ret.RescanCount = Me.RescanCount
 
     ' New containers are built, but PalletLineItem and BadTagLineItem are classes, so the clone
     ' shares those objects. Changing Qty on a line in the clone also changes it in the original.
-    ret.mRFIDItemBaseList = New SortedDictionary(Of String, Lordezo.RFIDItemBaseRecord)
-    For Each ThisRecord In Me.mRFIDItemBaseList
-      ret.mRFIDItemBaseList.Add(ThisRecord.Key, ThisRecord.Value)
-    Next
+    If Not Me.mRFIDItemBaseList Is Nothing Then
+      ret.mRFIDItemBaseList = New SortedDictionary(Of String, Lordezo.RFIDItemBaseRecord)
+      For Each ThisRecord In Me.mRFIDItemBaseList
+        ret.mRFIDItemBaseList.Add(ThisRecord.Key, ThisRecord.Value)
+      Next
+    End If
 
     ret.mTagList = New List(Of String)
     ret.mTagList.AddRange(Me.mTagList)

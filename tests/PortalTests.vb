@@ -70,6 +70,9 @@ Public Class PortalTests
         g.AddTag(Tag("500", 1), Nothing, Nothing) : g.AddTag(Tag("500", 2), Nothing, Nothing) : g.AddTag(Foreign, Nothing, Nothing)
         states.Add(String.Format("{0}{1}{2}", g.IsShort, g.IsValid, g.IsOver))
         Assert.That(states, [Is].EqualTo({"TrueFalseFalse", "FalseTrueFalse", "FalseFalseTrue", "FalseFalseFalse"}))
+        ' A clone, of a group with no item base list, judges tags against the same expected item.
+        Dim copy As PalletGroup = g.Clone()
+        Assert.That(copy.AddTag(Tag("500", 3), Nothing, Nothing), [Is].True)
     End Sub
 
     <Test>
