@@ -32,7 +32,7 @@ Public Class NumberPad
         Set(ByVal value As Boolean)
             _AllowNegatives = value
             BtnNegative.Visible = value
-            If Data.Contains(ResourceStrings.ReadString(14243)) Then
+            If Data.Contains(ResourceStrings.ReadString(14243)) And value = False Then
                 Data = Data.Replace(ResourceStrings.ReadString(14243), "")
             End If
         End Set
@@ -46,7 +46,7 @@ Public Class NumberPad
             _AllowDecimals = value
             BtnDecimal.Visible = value
             If Data.Contains(ResourceStrings.ReadString(6017)) And value = False Then
-                Data = Math.Round(CDbl(Data), ResourceBlob.ReadInt(12828)).ToString()
+                Data = Math.Round(If(IsNumeric(Data), CDbl(Data), 0), ResourceBlob.ReadInt(12828)).ToString()
             End If
         End Set
     End Property

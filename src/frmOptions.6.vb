@@ -7,17 +7,18 @@ Partial Public Class frmOptions
 #Region "ping"
    Private Sub TestPingHost(ByVal PIP As String)
       Try
-         Dim Ping As New Ping
+         Using Ping As New Ping
          ' Send is synchronous and its second argument is a timeout in milliseconds, so an
          ' unanswered ping holds this method for up to 9524 ms. A malformed address makes
          ' IPAddress.Parse throw before any ping is sent.
          Dim Reply As PingReply = Ping.Send(IPAddress.Parse(PIP), 9524)
 
          If CInt(Reply.Status) = NetworkInformation.IPStatus.Success Then
-            Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show("We have connected to IP: ", "", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
+            Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show("We have connected to IP: " & PIP, "", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
          Else
-            Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show("We did not connect to IP: " & Reply.Address.ToString(), "", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
+            Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show("We did not connect to IP: " & PIP, "", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
          End If
+         End Using
       Catch ex As Exception
          ' Parse and ping exceptions end here and are only shown in a message box, never rethrown.
          Dim Result As System.Windows.Forms.DialogResult = MessageBox.Show(ex.Message, "TestConnection:", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
