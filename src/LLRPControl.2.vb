@@ -72,7 +72,7 @@ Partial Public Class LLRPControl
         ' mWriteTagStopped has to be signalled by the stop handling; if it is not signalled
         ' within Timeout_ms, False is returned and the stop request remains queued.
         If Not mWriteTagStopped.WaitOne(Timeout_ms, True) Then
-            RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "StopWriteTagWithWait timed out after Timeout={0}ms")
+            RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "StopWriteTagWithWait timed out after Timeout={0}ms", Timeout_ms)
         Else
             WriteTagStopped = True
         End If
@@ -119,7 +119,7 @@ Partial Public Class LLRPControl
         Me.StopKillTag()
         ' Returns False when mKillTagStopped is not signalled within Timeout_ms.
         If Not mKillTagStopped.WaitOne(Timeout_ms, True) Then
-            RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "StopWriteTagWithWait timed out after Timeout={0}ms")
+            RenleTro.Logger.Log(RenleTro.Logger.LogLevel.Warning, "StopWriteTagWithWait timed out after Timeout={0}ms", Timeout_ms)
         Else
             KillStopped = True
         End If

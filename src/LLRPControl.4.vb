@@ -93,7 +93,7 @@ Partial Public Class LLRPControl
         Result = mLLRPComm.DeleteAccessSpec(CUInt(ResourceBlob.ReadInt(10372)))
 
         'Delete all ROSpecs
-        Result = mLLRPComm.DeleteROSpec(CUInt(ResourceBlob.ReadInt(10376)))
+        Result = mLLRPComm.DeleteROSpec(CUInt(ResourceBlob.ReadInt(10376))) And Result
 
         Return Result
     End Function

@@ -212,16 +212,17 @@ Partial Public Class LLRPControl
         EnableROSpec(mLLRPComm, mROSpec)
 
         'write the write access spec to the reader
-        AddAccessSpec(mLLRPComm, mAccessSpec)
+        Dim result As Boolean = AddAccessSpec(mLLRPComm, mAccessSpec)
 
         'start read and write tags
-        Dim result As Boolean = _
+        result = _
                 EnableAccessSpec(mLLRPComm, _
-                                 mAccessSpec.AccessSpecID)
+                                 mAccessSpec.AccessSpecID) And result
         ' The access spec is added and enabled before the ROSpec starts, so it is active from
-        ' the first inventory round.
-        result = EnableROSpec(mLLRPComm, mROSpec.ROSpecID)
-        result = StartROSpec(mLLRPComm, mROSpec.ROSpecID)
+        ' the first inventory round. A step the reader refuses fails the write.
+        result = EnableROSpec(mLLRPComm, mROSpec.ROSpecID) And result
+        result = StartROSpec(mLLRPComm, mROSpec.ROSpecID) And result
+        If Not result Then BlockingEnqueue(mEventQueue, New CtrlEvent(CtrlEventId.TagWriteFailed, "TagWriteErrorMessage"))
 
     End Sub
 
