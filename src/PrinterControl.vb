@@ -419,13 +419,12 @@ Public Class PrinterControl
     ElseIf (Not IsEmpty(mPortName)) Then
       bConnected = ConnectNetwork(mPortName, mBaudRate)
     End If
-    ' A failed connect blocks this thread for 60000 ms (60 s), so a stop request is not noticed
-    ' until the sleep ends.
+    ' A failed connect waits 60000 ms (60 s) before the retry; a stop request ends the wait.
     If (Not bConnected) Then
       ' Connection failed.
       SetState(CtrlState.Faulted)
       ' Wait before retrying.
-      Thread.Sleep(RECONNECT_DELAY)
+      StopEvent.WaitOne(RECONNECT_DELAY, False)
       Exit Sub
     End If
 

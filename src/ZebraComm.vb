@@ -314,6 +314,7 @@ Public Class ZebraComm
             Dim SendResult As Boolean = SendData(Chr(&H1B) & "~WC")
             Result = GetReply()
         Catch ex As Exception
+            Logger.DeveloperDebug(Logger.LogLevel.Error, "ZebraComm.GetConfig() Exception: {0}", {ex.ToString()})
         End Try
         Return Result
     End Function
