@@ -9,29 +9,29 @@ Partial Public Class frmOptions
     Private Sub LoadPrinters()
         Dim oPrinters() As String
         oPrinters = GetAvailablePrinters()
-        Me.PrinterComboBox.Items.Clear()
+        Me._zebraPrinterPortComboBox.Items.Clear()
         ' Array.Sort throws if GetAvailablePrinters returns Nothing.
         Array.Sort(oPrinters, New PrinterNameComparer)
         Dim sP As String
         For Each sP In oPrinters
-            Me.PrinterComboBox.Items.Add(sP)
+            Me._zebraPrinterPortComboBox.Items.Add(sP)
         Next
     End Sub
     Private Sub BtnChangePasswordClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Only a trimmed match with the stored admin password lets the change go ahead; otherwise
         ' a message is shown and nothing is stored.
-        If EncryptStringMD5(Trim(Me.ContactTextBox.Text)) = My.Settings.AdminPassword Then
+        If EncryptStringMD5(Trim(Me._currentPasswordTextBox.Text)) = My.Settings.AdminPassword Then
             ' The new entry and its confirmation must match exactly, untrimmed, but the stored
             ' value is trimmed.
-            If Me.MarginTextBox.Text = Me.PrinterNameConfirmTextBox.Text Then
-                My.Settings.AdminPassword = EncryptStringMD5(Trim(Me.MarginTextBox.Text))
+            If Me._newPassword1TextBox.Text = Me._newPassword2TextBox.Text Then
+                My.Settings.AdminPassword = EncryptStringMD5(Trim(Me._newPassword1TextBox.Text))
                 ' Saved at once, so the new password stays even if the dialog is then cancelled.
                 My.Settings.Save()
                 ' Clearing the three fields means a further change needs the current password
                 ' typed again.
-                Me.ContactTextBox.Text = Nothing
-                Me.MarginTextBox.Text = Nothing
-                Me.PrinterNameConfirmTextBox.Text = Nothing
+                Me._currentPasswordTextBox.Text = Nothing
+                Me._newPassword1TextBox.Text = Nothing
+                Me._newPassword2TextBox.Text = Nothing
             Else
                 Dim result As DialogResult = MessageBox.Show(ResourceStrings.ReadString(11624), ResourceStrings.ReadString(4669), CType(ResourceBlob.ReadInt(9136), MessageBoxButtons), CType(ResourceBlob.ReadInt(9140), MessageBoxIcon), CType(ResourceBlob.ReadInt(9144), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(9148), MessageBoxOptions))
             End If
@@ -42,9 +42,9 @@ Partial Public Class frmOptions
     Private Sub BtnTestClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Disabled while TryConnect runs so a second click cannot start another test; if
         ' TryConnect throws, the button stays disabled.
-        Me.TestButton.Enabled = False
-        Me.TryConnect(Me.HostAddressTextBox.Text.Trim())
-        Me.TestButton.Enabled = True
+        Me._sqlTestButton.Enabled = False
+        Me.TryConnect(Me._sqlConnectionStringTextBox.Text.Trim())
+        Me._sqlTestButton.Enabled = True
     End Sub
     Private Sub BtnOkClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' When validation fails, DialogResult stays unset and the dialog remains open for
@@ -64,30 +64,30 @@ Partial Public Class frmOptions
         ShowTab(TryCast(Ctrl.Parent, TabPage), Nothing)
     End Sub
     Private Sub OpenBoundObjects()
-        _formValidator.SetBinding(HostTextBox2, My.Settings.HostIPAddress)
-        Me.FileExtensionTextBox.Text = My.Settings.StationName
+        _formValidator.SetBinding(_hostIpAddressTextBox, My.Settings.HostIPAddress)
+        Me._stationNameTextBox.Text = My.Settings.StationName
         ' The interval is shown in whole seconds, e.g. 00:01:30 becomes 90.
-        Me.CopiesSpinEdit.Value = New Decimal(My.Settings.PalletScanTimer.TotalSeconds)
-        Me.EnableLoggingCheckBox.Checked = My.Settings.PalletID_IsMandatory
-        Me.AutoPrintCheckBox.Checked = My.Settings.RunSystemStandAlone
-        Me.AutoStartCheckBox.Checked = My.Settings.LabelTagUMIBitSet
-        Me.BarcodeTextBox.Text = My.Settings.ItemNumberFileLocation
+        Me._scanTimeSpinEdit.Value = New Decimal(My.Settings.PalletScanTimer.TotalSeconds)
+        Me._palletIdMandatoryCheckBox.Checked = My.Settings.PalletID_IsMandatory
+        Me._runInSaModeCheckBox.Checked = My.Settings.RunSystemStandAlone
+        Me._umiLabelsCheckBox.Checked = My.Settings.LabelTagUMIBitSet
+        Me._fileLocationTextBox.Text = My.Settings.ItemNumberFileLocation
         ' SelectedIndex throws if the stored index is beyond the item count.
-        Me.PaperSizeComboBox.SelectedIndex = My.Settings.CALVENEX96_FilterValue
-        Me.PortTextBox2.Text = My.Settings.CALVENEX96_MfrCode.ToString()
-        _formValidator.SetBinding(DescriptionTextBox, My.Settings.CALVENEX96_PlantCode, CUInt(ResourceBlob.ReadInt(9184)), CUInt(ResourceBlob.ReadInt(9188)), ResourceBlob.ReadInt(9192) <> 0, ResourceBlob.ReadInt(9196) <> 0)
-        _formValidator.SetBinding(PasswordTextBox, My.Settings.CALVENEX96_StationId, CUInt(ResourceBlob.ReadInt(9200)), CUInt(ResourceBlob.ReadInt(9204)), ResourceBlob.ReadInt(9208) <> 0, ResourceBlob.ReadInt(9212) <> 0)
+        Me._filterValueComboBox.SelectedIndex = My.Settings.CALVENEX96_FilterValue
+        Me._mfrCodeTextBox.Text = My.Settings.CALVENEX96_MfrCode.ToString()
+        _formValidator.SetBinding(_plantCodeTextBox, My.Settings.CALVENEX96_PlantCode, CUInt(ResourceBlob.ReadInt(9184)), CUInt(ResourceBlob.ReadInt(9188)), ResourceBlob.ReadInt(9192) <> 0, ResourceBlob.ReadInt(9196) <> 0)
+        _formValidator.SetBinding(_stationIdTextBox, My.Settings.CALVENEX96_StationId, CUInt(ResourceBlob.ReadInt(9200)), CUInt(ResourceBlob.ReadInt(9204)), ResourceBlob.ReadInt(9208) <> 0, ResourceBlob.ReadInt(9212) <> 0)
         ' Each stored time of day is placed on today's date, e.g. 07:30 becomes today at 07:30.
-        Me.StartDatePicker.Value = Now.Date.Add(My.Settings.Shift1StartTime)
-        Me.EndDatePicker.Value = Now.Date.Add(My.Settings.Shift2StartTime)
-        Me.DefaultDatePicker.Value = Now.Date.Add(My.Settings.Shift3StartTime)
-        _formValidator.SetBinding(LabelTextBox, My.Settings.ReaderIPAdrs)
-        _formValidator.SetBinding(DatabaseTextBox, My.Settings.ReaderTxPower_dBm, ResourceBlob.ReadDouble(9216), ResourceBlob.ReadDouble(9224), ResourceBlob.ReadInt(9232), ResourceBlob.ReadInt(9236) <> 0, ResourceBlob.ReadInt(9240) <> 0)
-        _formValidator.SetBinding(FourthTextBox, My.Settings.ReaderRxSens_dBm.ToString(), ResourceStrings.ReadString(11671), ResourceBlob.ReadInt(9244) <> 0)
+        Me._shift1StartTimePicker.Value = Now.Date.Add(My.Settings.Shift1StartTime)
+        Me._shift2StartTimePicker.Value = Now.Date.Add(My.Settings.Shift2StartTime)
+        Me._shift3StartTimePicker.Value = Now.Date.Add(My.Settings.Shift3StartTime)
+        _formValidator.SetBinding(_speedwayIpAddressTextBox, My.Settings.ReaderIPAdrs)
+        _formValidator.SetBinding(_rfidPowerTextBox, My.Settings.ReaderTxPower_dBm, ResourceBlob.ReadDouble(9216), ResourceBlob.ReadDouble(9224), ResourceBlob.ReadInt(9232), ResourceBlob.ReadInt(9236) <> 0, ResourceBlob.ReadInt(9240) <> 0)
+        _formValidator.SetBinding(_rxSensitivityTextBox, My.Settings.ReaderRxSens_dBm.ToString(), ResourceStrings.ReadString(11671), ResourceBlob.ReadInt(9244) <> 0)
         ' FindStringExact ignores case and returns -1, leaving no selection, when the stored
         ' printer is not in the list, so the list must be filled first.
-        Me.PrinterComboBox.SelectedIndex = Me.PrinterComboBox.FindStringExact(My.Settings.Zebra_Com)
-        _formValidator.SetBinding(HostAddressTextBox, My.Settings.HostDBConnectionString.Trim())
-        _expectedText = Me.HostAddressTextBox.Text.Trim()
+        Me._zebraPrinterPortComboBox.SelectedIndex = Me._zebraPrinterPortComboBox.FindStringExact(My.Settings.Zebra_Com)
+        _formValidator.SetBinding(_sqlConnectionStringTextBox, My.Settings.HostDBConnectionString.Trim())
+        _expectedText = Me._sqlConnectionStringTextBox.Text.Trim()
     End Sub
 End Class

@@ -1,689 +1,638 @@
 Partial Class frmOptions
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents PrinterLabel As System.Windows.Forms.Label
-    Friend WithEvents ServerLabel As System.Windows.Forms.Label
-    Friend WithEvents SaveButton As System.Windows.Forms.Button
-    Friend WithEvents CancelButton As System.Windows.Forms.Button
-    Friend WithEvents EnableLoggingCheckBox2 As System.Windows.Forms.CheckBox
-    Friend WithEvents TimeoutLabel As System.Windows.Forms.Label
-    Friend WithEvents TimeoutTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PortLabel As System.Windows.Forms.Label
-    Friend WithEvents PortTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents HostLabel As System.Windows.Forms.Label
-    Friend WithEvents HostTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents UserLabel As System.Windows.Forms.Label
-    Friend WithEvents UserTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents BrowseButton2 As System.Windows.Forms.Button
-    Friend WithEvents PasswordLabel As System.Windows.Forms.Label
-    Friend WithEvents HostAddressTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents TestButton As System.Windows.Forms.Button
-    Friend WithEvents FolderLabel As System.Windows.Forms.Label
-    Friend WithEvents FileNameLabel As System.Windows.Forms.Label
-    Friend WithEvents HostTextBox2 As System.Windows.Forms.TextBox
-    Friend WithEvents FileExtensionLabel As System.Windows.Forms.Label
-    Friend WithEvents FileExtensionTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents CopiesLabel As System.Windows.Forms.Label
-    Friend WithEvents PaperSizeLabel As System.Windows.Forms.Label
-    Friend WithEvents MarginLabel As System.Windows.Forms.Label
-    Friend WithEvents MarginTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ScaleLabel As System.Windows.Forms.Label
-    Friend WithEvents PrinterNameConfirmTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents ChooseFontButton As System.Windows.Forms.Button
-    Friend WithEvents FontLabel As System.Windows.Forms.Label
-    Friend WithEvents ContactTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents FontSizeLabel As System.Windows.Forms.Label
-    Friend WithEvents DatabaseTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents OrientationLabel As System.Windows.Forms.Label
-    Friend WithEvents MainTabControl As System.Windows.Forms.TabControl
-    Friend WithEvents GeneralTab As System.Windows.Forms.TabPage
-    Friend WithEvents ConnectionTab As System.Windows.Forms.TabPage
-    Friend WithEvents LoggingTab As System.Windows.Forms.TabPage
-    Friend WithEvents PrintingTab As System.Windows.Forms.TabPage
-    Friend WithEvents AdvancedTab As System.Windows.Forms.TabPage
-    Friend WithEvents AddPrinterButton As System.Windows.Forms.Button
-    Friend WithEvents RemovePrinterButton As System.Windows.Forms.Button
-    Friend WithEvents PrinterListLabel As System.Windows.Forms.Label
-    Friend WithEvents ButtonLayoutPanel As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents OkButton As System.Windows.Forms.Button
-    Friend WithEvents ApplyButton As System.Windows.Forms.Button
-    Friend WithEvents LabelTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents LogBrowseButton As System.Windows.Forms.Button
-    Friend WithEvents ApplyButton2 As System.Windows.Forms.Button
-    Friend WithEvents PrinterGroupBox As System.Windows.Forms.GroupBox
-
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.PrinterLabel = New System.Windows.Forms.Label()
-        Me.ServerLabel = New System.Windows.Forms.Label()
-        Me.ButtonLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
-        Me.ApplyButton = New System.Windows.Forms.Button()
-        Me.OkButton = New System.Windows.Forms.Button()
-        Me.LogBrowseButton = New System.Windows.Forms.Button()
-        Me.BrowseButton = New System.Windows.Forms.Button()
-        Me.FilterAddButton = New System.Windows.Forms.Button()
-        Me.FilterRemoveButton = New System.Windows.Forms.Button()
-        Me.PrinterBrowseButton = New System.Windows.Forms.Button()
-        Me.MainTabControl = New System.Windows.Forms.TabControl()
-        Me.GeneralTab = New System.Windows.Forms.TabPage()
-        Me.ConnectionTab = New System.Windows.Forms.TabPage()
-        Me.PrintingTab = New System.Windows.Forms.TabPage()
-        Me.GeneralTabPage = New System.Windows.Forms.TabPage()
-        Me.PrinterTabPage = New System.Windows.Forms.TabPage()
-        Me.DateTabPage = New System.Windows.Forms.TabPage()
-        Me.LoggingTab = New System.Windows.Forms.TabPage()
-        Me.AdvancedTab = New System.Windows.Forms.TabPage()
-        Me.FileNameLabel = New System.Windows.Forms.Label()
-        Me.HostTextBox2 = New System.Windows.Forms.TextBox()
-        Me.FileExtensionLabel = New System.Windows.Forms.Label()
-        Me.FileExtensionTextBox = New System.Windows.Forms.TextBox()
-        Me.PrinterListLabel = New System.Windows.Forms.Label()
-        Me.AddPrinterButton = New System.Windows.Forms.Button()
-        Me.CopiesSpinEdit = New DevExpress.XtraEditors.SpinEdit()
-        Me.RemovePrinterButton = New System.Windows.Forms.Button()
-        Me.EnableLoggingCheckBox = New System.Windows.Forms.CheckBox()
-        Me.AutoPrintCheckBox = New System.Windows.Forms.CheckBox()
-        Me.FileDialogLabel = New System.Windows.Forms.Label()
-        Me.BarcodeTextBox = New System.Windows.Forms.TextBox()
-        Me.DateBrowseButton = New System.Windows.Forms.Button()
-        Me.FolderLabel = New System.Windows.Forms.Label()
-        Me.LabelTextBox = New System.Windows.Forms.TextBox()
-        Me.ApplyButton2 = New System.Windows.Forms.Button()
-        Me.FontSizeLabel = New System.Windows.Forms.Label()
-        Me.DatabaseTextBox = New System.Windows.Forms.TextBox()
-        Me.OrientationLabel = New System.Windows.Forms.Label()
-        Me.FourthLabel = New System.Windows.Forms.Label()
-        Me.FourthTextBox = New System.Windows.Forms.TextBox()
-        Me.FifthLabel = New System.Windows.Forms.Label()
-        Me.PasswordLabel = New System.Windows.Forms.Label()
-        Me.HostAddressTextBox = New System.Windows.Forms.TextBox()
-        Me.TestButton = New System.Windows.Forms.Button()
-        Me.SixthLabel = New System.Windows.Forms.Label()
-        Me.PrinterComboBox = New System.Windows.Forms.ComboBox()
-        Me.PrinterPortLabel = New System.Windows.Forms.Label()
-        Me.PortTextBox2 = New System.Windows.Forms.TextBox()
-        Me.PrinterNameLabel = New System.Windows.Forms.Label()
-        Me.DescriptionTextBox = New System.Windows.Forms.TextBox()
-        Me.PrinterPathLabel = New System.Windows.Forms.Label()
-        Me.PasswordTextBox = New System.Windows.Forms.TextBox()
-        Me.FilterLabel = New System.Windows.Forms.Label()
-        Me.PaperSizeComboBox = New System.Windows.Forms.ComboBox()
-        Me.AutoStartCheckBox = New System.Windows.Forms.CheckBox()
-        Me.DateFormatLabel = New System.Windows.Forms.Label()
-        Me.StartDatePicker = New System.Windows.Forms.DateTimePicker()
-        Me.StartDateLabel = New System.Windows.Forms.Label()
-        Me.EndDatePicker = New System.Windows.Forms.DateTimePicker()
-        Me.EndDateLabel = New System.Windows.Forms.Label()
-        Me.DefaultDatePicker = New System.Windows.Forms.DateTimePicker()
-        Me.FontLabel = New System.Windows.Forms.Label()
-        Me.ContactTextBox = New System.Windows.Forms.TextBox()
-        Me.MarginLabel = New System.Windows.Forms.Label()
-        Me.MarginTextBox = New System.Windows.Forms.TextBox()
-        Me.ScaleLabel = New System.Windows.Forms.Label()
-        Me.PrinterNameConfirmTextBox = New System.Windows.Forms.TextBox()
-        Me.ChooseFontButton = New System.Windows.Forms.Button()
-        Me.SaveButton = New System.Windows.Forms.Button()
-        Me.CancelButton = New System.Windows.Forms.Button()
-        Me.BrowseFileDialog = New System.Windows.Forms.OpenFileDialog()
+        Me._optionNameLabel = New System.Windows.Forms.Label()
+        Me._separatorLabel = New System.Windows.Forms.Label()
+        Me._menuTableLayoutPanel = New System.Windows.Forms.TableLayoutPanel()
+        Me._generalButton = New System.Windows.Forms.Button()
+        Me._xPortalButton = New System.Windows.Forms.Button()
+        Me._databaseButton = New System.Windows.Forms.Button()
+        Me._zebraButton = New System.Windows.Forms.Button()
+        Me._tagDataButton = New System.Windows.Forms.Button()
+        Me._shiftsButton = New System.Windows.Forms.Button()
+        Me._securityButton = New System.Windows.Forms.Button()
+        Me._panelsTabControl = New System.Windows.Forms.TabControl()
+        Me._generalTabPage = New System.Windows.Forms.TabPage()
+        Me._xPortalTabPage = New System.Windows.Forms.TabPage()
+        Me._databaseTabPage = New System.Windows.Forms.TabPage()
+        Me._zebraTabPage = New System.Windows.Forms.TabPage()
+        Me._tagDataTabPage = New System.Windows.Forms.TabPage()
+        Me._shiftsTabPage = New System.Windows.Forms.TabPage()
+        Me._securityTabPage = New System.Windows.Forms.TabPage()
+        Me._emailNotificationTabPage = New System.Windows.Forms.TabPage()
+        Me._hostIpAddressLabel = New System.Windows.Forms.Label()
+        Me._hostIpAddressTextBox = New System.Windows.Forms.TextBox()
+        Me._stationNameLabel = New System.Windows.Forms.Label()
+        Me._stationNameTextBox = New System.Windows.Forms.TextBox()
+        Me._label1 = New System.Windows.Forms.Label()
+        Me._downActivityTimeoutButton = New System.Windows.Forms.Button()
+        Me._scanTimeSpinEdit = New DevExpress.XtraEditors.SpinEdit()
+        Me._upActivityTimeoutButton = New System.Windows.Forms.Button()
+        Me._palletIdMandatoryCheckBox = New System.Windows.Forms.CheckBox()
+        Me._runInSaModeCheckBox = New System.Windows.Forms.CheckBox()
+        Me._label7 = New System.Windows.Forms.Label()
+        Me._fileLocationTextBox = New System.Windows.Forms.TextBox()
+        Me._ofdButton = New System.Windows.Forms.Button()
+        Me._speedwayIpAddressLabel = New System.Windows.Forms.Label()
+        Me._speedwayIpAddressTextBox = New System.Windows.Forms.TextBox()
+        Me._rfidPingButton = New System.Windows.Forms.Button()
+        Me._rg900PowerLabel = New System.Windows.Forms.Label()
+        Me._rfidPowerTextBox = New System.Windows.Forms.TextBox()
+        Me._rg900PowerUomLabel = New System.Windows.Forms.Label()
+        Me._label2 = New System.Windows.Forms.Label()
+        Me._rxSensitivityTextBox = New System.Windows.Forms.TextBox()
+        Me._label6 = New System.Windows.Forms.Label()
+        Me._sqlConnectionStringLabel = New System.Windows.Forms.Label()
+        Me._sqlConnectionStringTextBox = New System.Windows.Forms.TextBox()
+        Me._sqlTestButton = New System.Windows.Forms.Button()
+        Me._label8 = New System.Windows.Forms.Label()
+        Me._zebraPrinterPortComboBox = New System.Windows.Forms.ComboBox()
+        Me._mfrCodeLabel = New System.Windows.Forms.Label()
+        Me._mfrCodeTextBox = New System.Windows.Forms.TextBox()
+        Me._plantCodeLabel = New System.Windows.Forms.Label()
+        Me._plantCodeTextBox = New System.Windows.Forms.TextBox()
+        Me._stationIdLabel = New System.Windows.Forms.Label()
+        Me._stationIdTextBox = New System.Windows.Forms.TextBox()
+        Me._filterValueLabel = New System.Windows.Forms.Label()
+        Me._filterValueComboBox = New System.Windows.Forms.ComboBox()
+        Me._umiLabelsCheckBox = New System.Windows.Forms.CheckBox()
+        Me._shift1StartTimeLabel = New System.Windows.Forms.Label()
+        Me._shift1StartTimePicker = New System.Windows.Forms.DateTimePicker()
+        Me._shift2StartTimeLabel = New System.Windows.Forms.Label()
+        Me._shift2StartTimePicker = New System.Windows.Forms.DateTimePicker()
+        Me._shift3StartTimeLabel = New System.Windows.Forms.Label()
+        Me._shift3StartTimePicker = New System.Windows.Forms.DateTimePicker()
+        Me._currentPasswordLabel = New System.Windows.Forms.Label()
+        Me._currentPasswordTextBox = New System.Windows.Forms.TextBox()
+        Me._newPassword1Label = New System.Windows.Forms.Label()
+        Me._newPassword1TextBox = New System.Windows.Forms.TextBox()
+        Me._newPassword2Label = New System.Windows.Forms.Label()
+        Me._newPassword2TextBox = New System.Windows.Forms.TextBox()
+        Me._setNewPasswordButton = New System.Windows.Forms.Button()
+        Me._okButton = New System.Windows.Forms.Button()
+        Me._cancelButton = New System.Windows.Forms.Button()
+        Me._ofdItemNumbersDialog = New System.Windows.Forms.OpenFileDialog()
         Me.SuspendLayout()
         '
-        'PrinterLabel
+        '_optionNameLabel
         '
-        Me.PrinterLabel.Name = "PrinterLabel"
-        Me.PrinterLabel.Location = New System.Drawing.Point(150, 8)
-        Me.PrinterLabel.Size = New System.Drawing.Size(560, 24)
-        Me.PrinterLabel.Font = New System.Drawing.Font(Me.Font.FontFamily, 12.0!, System.Drawing.FontStyle.Bold)
+        Me._optionNameLabel.Name = "_optionNameLabel"
+        Me._optionNameLabel.Location = New System.Drawing.Point(150, 8)
+        Me._optionNameLabel.Size = New System.Drawing.Size(560, 24)
+        Me._optionNameLabel.Font = New System.Drawing.Font(Me.Font.FontFamily, 12.0!, System.Drawing.FontStyle.Bold)
         '
-        'ServerLabel
+        '_separatorLabel
         '
-        Me.ServerLabel.Name = "ServerLabel"
-        Me.ServerLabel.Location = New System.Drawing.Point(150, 34)
-        Me.ServerLabel.Size = New System.Drawing.Size(560, 2)
-        Me.ServerLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
+        Me._separatorLabel.Name = "_separatorLabel"
+        Me._separatorLabel.Location = New System.Drawing.Point(150, 34)
+        Me._separatorLabel.Size = New System.Drawing.Size(560, 2)
+        Me._separatorLabel.BorderStyle = System.Windows.Forms.BorderStyle.Fixed3D
         '
-        'ButtonLayoutPanel
+        '_menuTableLayoutPanel
         '
-        Me.ButtonLayoutPanel.Name = "ButtonLayoutPanel"
-        Me.ButtonLayoutPanel.Location = New System.Drawing.Point(8, 8)
-        Me.ButtonLayoutPanel.Size = New System.Drawing.Size(134, 420)
-        Me.ButtonLayoutPanel.ColumnCount = 1
-        Me.ButtonLayoutPanel.RowCount = 7
+        Me._menuTableLayoutPanel.Name = "_menuTableLayoutPanel"
+        Me._menuTableLayoutPanel.Location = New System.Drawing.Point(8, 8)
+        Me._menuTableLayoutPanel.Size = New System.Drawing.Size(134, 420)
+        Me._menuTableLayoutPanel.ColumnCount = 1
+        Me._menuTableLayoutPanel.RowCount = 7
         '
-        'ApplyButton
+        '_generalButton
         '
-        Me.ApplyButton.Size = New System.Drawing.Size(126, 50)
-        Me.ApplyButton.Text = "General"
-        Me.ApplyButton.Name = "btnGeneral"
-        Me.ButtonLayoutPanel.Controls.Add(Me.ApplyButton)
+        Me._generalButton.Size = New System.Drawing.Size(126, 50)
+        Me._generalButton.Text = "General"
+        Me._generalButton.Name = "btnGeneral"
+        Me._menuTableLayoutPanel.Controls.Add(Me._generalButton)
         '
-        'OkButton
+        '_xPortalButton
         '
-        Me.OkButton.Size = New System.Drawing.Size(126, 50)
-        Me.OkButton.Text = "Reader"
-        Me.OkButton.Name = "btnXPortal"
-        Me.ButtonLayoutPanel.Controls.Add(Me.OkButton)
+        Me._xPortalButton.Size = New System.Drawing.Size(126, 50)
+        Me._xPortalButton.Text = "Reader"
+        Me._xPortalButton.Name = "btnXPortal"
+        Me._menuTableLayoutPanel.Controls.Add(Me._xPortalButton)
         '
-        'LogBrowseButton
+        '_databaseButton
         '
-        Me.LogBrowseButton.Size = New System.Drawing.Size(126, 50)
-        Me.LogBrowseButton.Text = "Host Database"
-        Me.LogBrowseButton.Name = "btnDatabase"
-        Me.ButtonLayoutPanel.Controls.Add(Me.LogBrowseButton)
+        Me._databaseButton.Size = New System.Drawing.Size(126, 50)
+        Me._databaseButton.Text = "Host Database"
+        Me._databaseButton.Name = "btnDatabase"
+        Me._menuTableLayoutPanel.Controls.Add(Me._databaseButton)
         '
-        'BrowseButton
+        '_zebraButton
         '
-        Me.BrowseButton.Size = New System.Drawing.Size(126, 50)
-        Me.BrowseButton.Text = "Printer"
-        Me.BrowseButton.Name = "btnZebra"
-        Me.ButtonLayoutPanel.Controls.Add(Me.BrowseButton)
+        Me._zebraButton.Size = New System.Drawing.Size(126, 50)
+        Me._zebraButton.Text = "Printer"
+        Me._zebraButton.Name = "btnZebra"
+        Me._menuTableLayoutPanel.Controls.Add(Me._zebraButton)
         '
-        'FilterAddButton
+        '_tagDataButton
         '
-        Me.FilterAddButton.Size = New System.Drawing.Size(126, 50)
-        Me.FilterAddButton.Text = "Tag Data"
-        Me.FilterAddButton.Name = "btnTagData"
-        Me.ButtonLayoutPanel.Controls.Add(Me.FilterAddButton)
+        Me._tagDataButton.Size = New System.Drawing.Size(126, 50)
+        Me._tagDataButton.Text = "Tag Data"
+        Me._tagDataButton.Name = "btnTagData"
+        Me._menuTableLayoutPanel.Controls.Add(Me._tagDataButton)
         '
-        'FilterRemoveButton
+        '_shiftsButton
         '
-        Me.FilterRemoveButton.Size = New System.Drawing.Size(126, 50)
-        Me.FilterRemoveButton.Text = "Shifts"
-        Me.FilterRemoveButton.Name = "btnShifts"
-        Me.ButtonLayoutPanel.Controls.Add(Me.FilterRemoveButton)
+        Me._shiftsButton.Size = New System.Drawing.Size(126, 50)
+        Me._shiftsButton.Text = "Shifts"
+        Me._shiftsButton.Name = "btnShifts"
+        Me._menuTableLayoutPanel.Controls.Add(Me._shiftsButton)
         '
-        'PrinterBrowseButton
+        '_securityButton
         '
-        Me.PrinterBrowseButton.Size = New System.Drawing.Size(126, 50)
-        Me.PrinterBrowseButton.Text = "Security"
-        Me.PrinterBrowseButton.Name = "btnSecurity"
-        Me.ButtonLayoutPanel.Controls.Add(Me.PrinterBrowseButton)
+        Me._securityButton.Size = New System.Drawing.Size(126, 50)
+        Me._securityButton.Text = "Security"
+        Me._securityButton.Name = "btnSecurity"
+        Me._menuTableLayoutPanel.Controls.Add(Me._securityButton)
         '
-        'MainTabControl
+        '_panelsTabControl
         '
-        Me.MainTabControl.Name = "MainTabControl"
-        Me.MainTabControl.Location = New System.Drawing.Point(150, 40)
-        Me.MainTabControl.Size = New System.Drawing.Size(560, 380)
+        Me._panelsTabControl.Name = "_panelsTabControl"
+        Me._panelsTabControl.Location = New System.Drawing.Point(150, 40)
+        Me._panelsTabControl.Size = New System.Drawing.Size(560, 380)
         '
-        'GeneralTab
+        '_generalTabPage
         '
-        Me.GeneralTab.Text = "General"
-        Me.GeneralTab.Name = "tpGeneral"
-        Me.MainTabControl.TabPages.Add(Me.GeneralTab)
+        Me._generalTabPage.Text = "General"
+        Me._generalTabPage.Name = "tpGeneral"
+        Me._panelsTabControl.TabPages.Add(Me._generalTabPage)
         '
-        'ConnectionTab
+        '_xPortalTabPage
         '
-        Me.ConnectionTab.Text = "Reader"
-        Me.ConnectionTab.Name = "tpXPortal"
-        Me.MainTabControl.TabPages.Add(Me.ConnectionTab)
+        Me._xPortalTabPage.Text = "Reader"
+        Me._xPortalTabPage.Name = "tpXPortal"
+        Me._panelsTabControl.TabPages.Add(Me._xPortalTabPage)
         '
-        'PrintingTab
+        '_databaseTabPage
         '
-        Me.PrintingTab.Text = "Host Database"
-        Me.PrintingTab.Name = "tpDatabase"
-        Me.MainTabControl.TabPages.Add(Me.PrintingTab)
+        Me._databaseTabPage.Text = "Host Database"
+        Me._databaseTabPage.Name = "tpDatabase"
+        Me._panelsTabControl.TabPages.Add(Me._databaseTabPage)
         '
-        'GeneralTabPage
+        '_zebraTabPage
         '
-        Me.GeneralTabPage.Text = "Printer"
-        Me.GeneralTabPage.Name = "tpZebra"
-        Me.MainTabControl.TabPages.Add(Me.GeneralTabPage)
+        Me._zebraTabPage.Text = "Printer"
+        Me._zebraTabPage.Name = "tpZebra"
+        Me._panelsTabControl.TabPages.Add(Me._zebraTabPage)
         '
-        'PrinterTabPage
+        '_tagDataTabPage
         '
-        Me.PrinterTabPage.Text = "Tag Data"
-        Me.PrinterTabPage.Name = "tpTagData"
-        Me.MainTabControl.TabPages.Add(Me.PrinterTabPage)
+        Me._tagDataTabPage.Text = "Tag Data"
+        Me._tagDataTabPage.Name = "tpTagData"
+        Me._panelsTabControl.TabPages.Add(Me._tagDataTabPage)
         '
-        'DateTabPage
+        '_shiftsTabPage
         '
-        Me.DateTabPage.Text = "Shifts"
-        Me.DateTabPage.Name = "tpShifts"
-        Me.MainTabControl.TabPages.Add(Me.DateTabPage)
+        Me._shiftsTabPage.Text = "Shifts"
+        Me._shiftsTabPage.Name = "tpShifts"
+        Me._panelsTabControl.TabPages.Add(Me._shiftsTabPage)
         '
-        'LoggingTab
+        '_securityTabPage
         '
-        Me.LoggingTab.Text = "Security"
-        Me.LoggingTab.Name = "tpSecurity"
-        Me.MainTabControl.TabPages.Add(Me.LoggingTab)
+        Me._securityTabPage.Text = "Security"
+        Me._securityTabPage.Name = "tpSecurity"
+        Me._panelsTabControl.TabPages.Add(Me._securityTabPage)
         '
-        'AdvancedTab
+        '_emailNotificationTabPage
         '
-        Me.AdvancedTab.Text = "E-mail"
-        Me.AdvancedTab.Name = "tpEmail"
-        Me.MainTabControl.TabPages.Add(Me.AdvancedTab)
+        Me._emailNotificationTabPage.Text = "E-mail"
+        Me._emailNotificationTabPage.Name = "tpEmail"
+        Me._panelsTabControl.TabPages.Add(Me._emailNotificationTabPage)
         '
-        'FileNameLabel
+        '_hostIpAddressLabel
         '
-        Me.FileNameLabel.Name = "FileNameLabel"
-        Me.FileNameLabel.Location = New System.Drawing.Point(10, 12)
-        Me.FileNameLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FileNameLabel.Text = "Host IP address"
-        Me.GeneralTab.Controls.Add(Me.FileNameLabel)
+        Me._hostIpAddressLabel.Name = "_hostIpAddressLabel"
+        Me._hostIpAddressLabel.Location = New System.Drawing.Point(10, 12)
+        Me._hostIpAddressLabel.Size = New System.Drawing.Size(180, 20)
+        Me._hostIpAddressLabel.Text = "Host IP address"
+        Me._generalTabPage.Controls.Add(Me._hostIpAddressLabel)
         '
-        'HostTextBox2
+        '_hostIpAddressTextBox
         '
-        Me.HostTextBox2.Name = "HostTextBox2"
-        Me.HostTextBox2.Location = New System.Drawing.Point(200, 10)
-        Me.HostTextBox2.Size = New System.Drawing.Size(200, 20)
-        Me.GeneralTab.Controls.Add(Me.HostTextBox2)
+        Me._hostIpAddressTextBox.Name = "_hostIpAddressTextBox"
+        Me._hostIpAddressTextBox.Location = New System.Drawing.Point(200, 10)
+        Me._hostIpAddressTextBox.Size = New System.Drawing.Size(200, 20)
+        Me._generalTabPage.Controls.Add(Me._hostIpAddressTextBox)
         '
-        'FileExtensionLabel
+        '_stationNameLabel
         '
-        Me.FileExtensionLabel.Name = "FileExtensionLabel"
-        Me.FileExtensionLabel.Location = New System.Drawing.Point(10, 42)
-        Me.FileExtensionLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FileExtensionLabel.Text = "Station name"
-        Me.GeneralTab.Controls.Add(Me.FileExtensionLabel)
+        Me._stationNameLabel.Name = "_stationNameLabel"
+        Me._stationNameLabel.Location = New System.Drawing.Point(10, 42)
+        Me._stationNameLabel.Size = New System.Drawing.Size(180, 20)
+        Me._stationNameLabel.Text = "Station name"
+        Me._generalTabPage.Controls.Add(Me._stationNameLabel)
         '
-        'FileExtensionTextBox
+        '_stationNameTextBox
         '
-        Me.FileExtensionTextBox.Name = "FileExtensionTextBox"
-        Me.FileExtensionTextBox.Location = New System.Drawing.Point(200, 40)
-        Me.FileExtensionTextBox.Size = New System.Drawing.Size(200, 20)
-        Me.GeneralTab.Controls.Add(Me.FileExtensionTextBox)
+        Me._stationNameTextBox.Name = "_stationNameTextBox"
+        Me._stationNameTextBox.Location = New System.Drawing.Point(200, 40)
+        Me._stationNameTextBox.Size = New System.Drawing.Size(200, 20)
+        Me._generalTabPage.Controls.Add(Me._stationNameTextBox)
         '
-        'PrinterListLabel
+        '_label1
         '
-        Me.PrinterListLabel.Name = "PrinterListLabel"
-        Me.PrinterListLabel.Location = New System.Drawing.Point(10, 72)
-        Me.PrinterListLabel.Size = New System.Drawing.Size(180, 20)
-        Me.PrinterListLabel.Text = "Pallet scan time (s)"
-        Me.GeneralTab.Controls.Add(Me.PrinterListLabel)
+        Me._label1.Name = "_label1"
+        Me._label1.Location = New System.Drawing.Point(10, 72)
+        Me._label1.Size = New System.Drawing.Size(180, 20)
+        Me._label1.Text = "Pallet scan time (s)"
+        Me._generalTabPage.Controls.Add(Me._label1)
         '
-        'AddPrinterButton
+        '_downActivityTimeoutButton
         '
-        Me.AddPrinterButton.Name = "AddPrinterButton"
-        Me.AddPrinterButton.Location = New System.Drawing.Point(200, 68)
-        Me.AddPrinterButton.Size = New System.Drawing.Size(30, 26)
-        Me.AddPrinterButton.Text = "-"
-        Me.GeneralTab.Controls.Add(Me.AddPrinterButton)
+        Me._downActivityTimeoutButton.Name = "_downActivityTimeoutButton"
+        Me._downActivityTimeoutButton.Location = New System.Drawing.Point(200, 68)
+        Me._downActivityTimeoutButton.Size = New System.Drawing.Size(30, 26)
+        Me._downActivityTimeoutButton.Text = "-"
+        Me._generalTabPage.Controls.Add(Me._downActivityTimeoutButton)
         '
-        'CopiesSpinEdit
+        '_scanTimeSpinEdit
         '
-        Me.CopiesSpinEdit.Name = "CopiesSpinEdit"
-        Me.CopiesSpinEdit.Location = New System.Drawing.Point(235, 70)
-        Me.CopiesSpinEdit.Size = New System.Drawing.Size(80, 20)
-        Me.CopiesSpinEdit.Properties.MinValue = 1D
-        Me.CopiesSpinEdit.Properties.MaxValue = 600D
-        Me.GeneralTab.Controls.Add(Me.CopiesSpinEdit)
+        Me._scanTimeSpinEdit.Name = "_scanTimeSpinEdit"
+        Me._scanTimeSpinEdit.Location = New System.Drawing.Point(235, 70)
+        Me._scanTimeSpinEdit.Size = New System.Drawing.Size(80, 20)
+        Me._scanTimeSpinEdit.Properties.MinValue = 1D
+        Me._scanTimeSpinEdit.Properties.MaxValue = 600D
+        Me._generalTabPage.Controls.Add(Me._scanTimeSpinEdit)
         '
-        'RemovePrinterButton
+        '_upActivityTimeoutButton
         '
-        Me.RemovePrinterButton.Name = "RemovePrinterButton"
-        Me.RemovePrinterButton.Location = New System.Drawing.Point(320, 68)
-        Me.RemovePrinterButton.Size = New System.Drawing.Size(30, 26)
-        Me.RemovePrinterButton.Text = "+"
-        Me.GeneralTab.Controls.Add(Me.RemovePrinterButton)
+        Me._upActivityTimeoutButton.Name = "_upActivityTimeoutButton"
+        Me._upActivityTimeoutButton.Location = New System.Drawing.Point(320, 68)
+        Me._upActivityTimeoutButton.Size = New System.Drawing.Size(30, 26)
+        Me._upActivityTimeoutButton.Text = "+"
+        Me._generalTabPage.Controls.Add(Me._upActivityTimeoutButton)
         '
-        'EnableLoggingCheckBox
+        '_palletIdMandatoryCheckBox
         '
-        Me.EnableLoggingCheckBox.Name = "EnableLoggingCheckBox"
-        Me.EnableLoggingCheckBox.Location = New System.Drawing.Point(10, 104)
-        Me.EnableLoggingCheckBox.Size = New System.Drawing.Size(300, 22)
-        Me.EnableLoggingCheckBox.Text = "Pallet id is mandatory"
-        Me.GeneralTab.Controls.Add(Me.EnableLoggingCheckBox)
+        Me._palletIdMandatoryCheckBox.Name = "_palletIdMandatoryCheckBox"
+        Me._palletIdMandatoryCheckBox.Location = New System.Drawing.Point(10, 104)
+        Me._palletIdMandatoryCheckBox.Size = New System.Drawing.Size(300, 22)
+        Me._palletIdMandatoryCheckBox.Text = "Pallet id is mandatory"
+        Me._generalTabPage.Controls.Add(Me._palletIdMandatoryCheckBox)
         '
-        'AutoPrintCheckBox
+        '_runInSaModeCheckBox
         '
-        Me.AutoPrintCheckBox.Name = "AutoPrintCheckBox"
-        Me.AutoPrintCheckBox.Location = New System.Drawing.Point(10, 130)
-        Me.AutoPrintCheckBox.Size = New System.Drawing.Size(300, 22)
-        Me.AutoPrintCheckBox.Text = "Run stand-alone (item file)"
-        Me.GeneralTab.Controls.Add(Me.AutoPrintCheckBox)
+        Me._runInSaModeCheckBox.Name = "_runInSaModeCheckBox"
+        Me._runInSaModeCheckBox.Location = New System.Drawing.Point(10, 130)
+        Me._runInSaModeCheckBox.Size = New System.Drawing.Size(300, 22)
+        Me._runInSaModeCheckBox.Text = "Run stand-alone (item file)"
+        Me._generalTabPage.Controls.Add(Me._runInSaModeCheckBox)
         '
-        'FileDialogLabel
+        '_label7
         '
-        Me.FileDialogLabel.Name = "FileDialogLabel"
-        Me.FileDialogLabel.Location = New System.Drawing.Point(10, 162)
-        Me.FileDialogLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FileDialogLabel.Text = "Item file"
-        Me.GeneralTab.Controls.Add(Me.FileDialogLabel)
+        Me._label7.Name = "_label7"
+        Me._label7.Location = New System.Drawing.Point(10, 162)
+        Me._label7.Size = New System.Drawing.Size(180, 20)
+        Me._label7.Text = "Item file"
+        Me._generalTabPage.Controls.Add(Me._label7)
         '
-        'BarcodeTextBox
+        '_fileLocationTextBox
         '
-        Me.BarcodeTextBox.Name = "BarcodeTextBox"
-        Me.BarcodeTextBox.Location = New System.Drawing.Point(200, 160)
-        Me.BarcodeTextBox.Size = New System.Drawing.Size(280, 20)
-        Me.GeneralTab.Controls.Add(Me.BarcodeTextBox)
+        Me._fileLocationTextBox.Name = "_fileLocationTextBox"
+        Me._fileLocationTextBox.Location = New System.Drawing.Point(200, 160)
+        Me._fileLocationTextBox.Size = New System.Drawing.Size(280, 20)
+        Me._generalTabPage.Controls.Add(Me._fileLocationTextBox)
         '
-        'DateBrowseButton
+        '_ofdButton
         '
-        Me.DateBrowseButton.Name = "DateBrowseButton"
-        Me.DateBrowseButton.Location = New System.Drawing.Point(485, 156)
-        Me.DateBrowseButton.Size = New System.Drawing.Size(30, 26)
-        Me.DateBrowseButton.Text = "..."
-        Me.GeneralTab.Controls.Add(Me.DateBrowseButton)
+        Me._ofdButton.Name = "_ofdButton"
+        Me._ofdButton.Location = New System.Drawing.Point(485, 156)
+        Me._ofdButton.Size = New System.Drawing.Size(30, 26)
+        Me._ofdButton.Text = "..."
+        Me._generalTabPage.Controls.Add(Me._ofdButton)
         '
-        'FolderLabel
+        '_speedwayIpAddressLabel
         '
-        Me.FolderLabel.Name = "FolderLabel"
-        Me.FolderLabel.Location = New System.Drawing.Point(10, 12)
-        Me.FolderLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FolderLabel.Text = "Reader IP address"
-        Me.ConnectionTab.Controls.Add(Me.FolderLabel)
+        Me._speedwayIpAddressLabel.Name = "_speedwayIpAddressLabel"
+        Me._speedwayIpAddressLabel.Location = New System.Drawing.Point(10, 12)
+        Me._speedwayIpAddressLabel.Size = New System.Drawing.Size(180, 20)
+        Me._speedwayIpAddressLabel.Text = "Reader IP address"
+        Me._xPortalTabPage.Controls.Add(Me._speedwayIpAddressLabel)
         '
-        'LabelTextBox
+        '_speedwayIpAddressTextBox
         '
-        Me.LabelTextBox.Name = "LabelTextBox"
-        Me.LabelTextBox.Location = New System.Drawing.Point(200, 10)
-        Me.LabelTextBox.Size = New System.Drawing.Size(150, 20)
-        Me.ConnectionTab.Controls.Add(Me.LabelTextBox)
+        Me._speedwayIpAddressTextBox.Name = "_speedwayIpAddressTextBox"
+        Me._speedwayIpAddressTextBox.Location = New System.Drawing.Point(200, 10)
+        Me._speedwayIpAddressTextBox.Size = New System.Drawing.Size(150, 20)
+        Me._xPortalTabPage.Controls.Add(Me._speedwayIpAddressTextBox)
         '
-        'ApplyButton2
+        '_rfidPingButton
         '
-        Me.ApplyButton2.Name = "ApplyButton2"
-        Me.ApplyButton2.Location = New System.Drawing.Point(360, 6)
-        Me.ApplyButton2.Size = New System.Drawing.Size(70, 28)
-        Me.ApplyButton2.Text = "Ping"
-        Me.ConnectionTab.Controls.Add(Me.ApplyButton2)
+        Me._rfidPingButton.Name = "_rfidPingButton"
+        Me._rfidPingButton.Location = New System.Drawing.Point(360, 6)
+        Me._rfidPingButton.Size = New System.Drawing.Size(70, 28)
+        Me._rfidPingButton.Text = "Ping"
+        Me._xPortalTabPage.Controls.Add(Me._rfidPingButton)
         '
-        'FontSizeLabel
+        '_rg900PowerLabel
         '
-        Me.FontSizeLabel.Name = "FontSizeLabel"
-        Me.FontSizeLabel.Location = New System.Drawing.Point(10, 42)
-        Me.FontSizeLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FontSizeLabel.Text = "Transmit power"
-        Me.ConnectionTab.Controls.Add(Me.FontSizeLabel)
+        Me._rg900PowerLabel.Name = "_rg900PowerLabel"
+        Me._rg900PowerLabel.Location = New System.Drawing.Point(10, 42)
+        Me._rg900PowerLabel.Size = New System.Drawing.Size(180, 20)
+        Me._rg900PowerLabel.Text = "Transmit power"
+        Me._xPortalTabPage.Controls.Add(Me._rg900PowerLabel)
         '
-        'DatabaseTextBox
+        '_rfidPowerTextBox
         '
-        Me.DatabaseTextBox.Name = "DatabaseTextBox"
-        Me.DatabaseTextBox.Location = New System.Drawing.Point(200, 40)
-        Me.DatabaseTextBox.Size = New System.Drawing.Size(80, 20)
-        Me.ConnectionTab.Controls.Add(Me.DatabaseTextBox)
+        Me._rfidPowerTextBox.Name = "_rfidPowerTextBox"
+        Me._rfidPowerTextBox.Location = New System.Drawing.Point(200, 40)
+        Me._rfidPowerTextBox.Size = New System.Drawing.Size(80, 20)
+        Me._xPortalTabPage.Controls.Add(Me._rfidPowerTextBox)
         '
-        'OrientationLabel
+        '_rg900PowerUomLabel
         '
-        Me.OrientationLabel.Name = "OrientationLabel"
-        Me.OrientationLabel.Location = New System.Drawing.Point(285, 42)
-        Me.OrientationLabel.Size = New System.Drawing.Size(40, 20)
-        Me.OrientationLabel.Text = "dBm"
-        Me.ConnectionTab.Controls.Add(Me.OrientationLabel)
+        Me._rg900PowerUomLabel.Name = "_rg900PowerUomLabel"
+        Me._rg900PowerUomLabel.Location = New System.Drawing.Point(285, 42)
+        Me._rg900PowerUomLabel.Size = New System.Drawing.Size(40, 20)
+        Me._rg900PowerUomLabel.Text = "dBm"
+        Me._xPortalTabPage.Controls.Add(Me._rg900PowerUomLabel)
         '
-        'FourthLabel
+        '_label2
         '
-        Me.FourthLabel.Name = "FourthLabel"
-        Me.FourthLabel.Location = New System.Drawing.Point(10, 72)
-        Me.FourthLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FourthLabel.Text = "Receive sensitivity"
-        Me.ConnectionTab.Controls.Add(Me.FourthLabel)
+        Me._label2.Name = "_label2"
+        Me._label2.Location = New System.Drawing.Point(10, 72)
+        Me._label2.Size = New System.Drawing.Size(180, 20)
+        Me._label2.Text = "Receive sensitivity"
+        Me._xPortalTabPage.Controls.Add(Me._label2)
         '
-        'FourthTextBox
+        '_rxSensitivityTextBox
         '
-        Me.FourthTextBox.Name = "FourthTextBox"
-        Me.FourthTextBox.Location = New System.Drawing.Point(200, 70)
-        Me.FourthTextBox.Size = New System.Drawing.Size(80, 20)
-        Me.ConnectionTab.Controls.Add(Me.FourthTextBox)
+        Me._rxSensitivityTextBox.Name = "_rxSensitivityTextBox"
+        Me._rxSensitivityTextBox.Location = New System.Drawing.Point(200, 70)
+        Me._rxSensitivityTextBox.Size = New System.Drawing.Size(80, 20)
+        Me._xPortalTabPage.Controls.Add(Me._rxSensitivityTextBox)
         '
-        'FifthLabel
+        '_label6
         '
-        Me.FifthLabel.Name = "FifthLabel"
-        Me.FifthLabel.Location = New System.Drawing.Point(285, 72)
-        Me.FifthLabel.Size = New System.Drawing.Size(40, 20)
-        Me.FifthLabel.Text = "dBm"
-        Me.ConnectionTab.Controls.Add(Me.FifthLabel)
+        Me._label6.Name = "_label6"
+        Me._label6.Location = New System.Drawing.Point(285, 72)
+        Me._label6.Size = New System.Drawing.Size(40, 20)
+        Me._label6.Text = "dBm"
+        Me._xPortalTabPage.Controls.Add(Me._label6)
         '
-        'PasswordLabel
+        '_sqlConnectionStringLabel
         '
-        Me.PasswordLabel.Name = "PasswordLabel"
-        Me.PasswordLabel.Location = New System.Drawing.Point(10, 12)
-        Me.PasswordLabel.Size = New System.Drawing.Size(400, 20)
-        Me.PasswordLabel.Text = "Host database connection string"
-        Me.PrintingTab.Controls.Add(Me.PasswordLabel)
+        Me._sqlConnectionStringLabel.Name = "_sqlConnectionStringLabel"
+        Me._sqlConnectionStringLabel.Location = New System.Drawing.Point(10, 12)
+        Me._sqlConnectionStringLabel.Size = New System.Drawing.Size(400, 20)
+        Me._sqlConnectionStringLabel.Text = "Host database connection string"
+        Me._databaseTabPage.Controls.Add(Me._sqlConnectionStringLabel)
         '
-        'HostAddressTextBox
+        '_sqlConnectionStringTextBox
         '
-        Me.HostAddressTextBox.Name = "HostAddressTextBox"
-        Me.HostAddressTextBox.Location = New System.Drawing.Point(10, 34)
-        Me.HostAddressTextBox.Size = New System.Drawing.Size(520, 20)
-        Me.PrintingTab.Controls.Add(Me.HostAddressTextBox)
+        Me._sqlConnectionStringTextBox.Name = "_sqlConnectionStringTextBox"
+        Me._sqlConnectionStringTextBox.Location = New System.Drawing.Point(10, 34)
+        Me._sqlConnectionStringTextBox.Size = New System.Drawing.Size(520, 20)
+        Me._databaseTabPage.Controls.Add(Me._sqlConnectionStringTextBox)
         '
-        'TestButton
+        '_sqlTestButton
         '
-        Me.TestButton.Name = "TestButton"
-        Me.TestButton.Location = New System.Drawing.Point(10, 64)
-        Me.TestButton.Size = New System.Drawing.Size(80, 28)
-        Me.TestButton.Text = "Test"
-        Me.PrintingTab.Controls.Add(Me.TestButton)
+        Me._sqlTestButton.Name = "_sqlTestButton"
+        Me._sqlTestButton.Location = New System.Drawing.Point(10, 64)
+        Me._sqlTestButton.Size = New System.Drawing.Size(80, 28)
+        Me._sqlTestButton.Text = "Test"
+        Me._databaseTabPage.Controls.Add(Me._sqlTestButton)
         '
-        'SixthLabel
+        '_label8
         '
-        Me.SixthLabel.Name = "SixthLabel"
-        Me.SixthLabel.Location = New System.Drawing.Point(10, 12)
-        Me.SixthLabel.Size = New System.Drawing.Size(180, 20)
-        Me.SixthLabel.Text = "Zebra printer port"
-        Me.GeneralTabPage.Controls.Add(Me.SixthLabel)
+        Me._label8.Name = "_label8"
+        Me._label8.Location = New System.Drawing.Point(10, 12)
+        Me._label8.Size = New System.Drawing.Size(180, 20)
+        Me._label8.Text = "Zebra printer port"
+        Me._zebraTabPage.Controls.Add(Me._label8)
         '
-        'PrinterComboBox
+        '_zebraPrinterPortComboBox
         '
-        Me.PrinterComboBox.Name = "PrinterComboBox"
-        Me.PrinterComboBox.Location = New System.Drawing.Point(200, 10)
-        Me.PrinterComboBox.Size = New System.Drawing.Size(200, 21)
-        Me.GeneralTabPage.Controls.Add(Me.PrinterComboBox)
+        Me._zebraPrinterPortComboBox.Name = "_zebraPrinterPortComboBox"
+        Me._zebraPrinterPortComboBox.Location = New System.Drawing.Point(200, 10)
+        Me._zebraPrinterPortComboBox.Size = New System.Drawing.Size(200, 21)
+        Me._zebraTabPage.Controls.Add(Me._zebraPrinterPortComboBox)
         '
-        'PrinterPortLabel
+        '_mfrCodeLabel
         '
-        Me.PrinterPortLabel.Name = "PrinterPortLabel"
-        Me.PrinterPortLabel.Location = New System.Drawing.Point(10, 12)
-        Me.PrinterPortLabel.Size = New System.Drawing.Size(180, 20)
-        Me.PrinterPortLabel.Text = "Manufacturer code"
-        Me.PrinterTabPage.Controls.Add(Me.PrinterPortLabel)
+        Me._mfrCodeLabel.Name = "_mfrCodeLabel"
+        Me._mfrCodeLabel.Location = New System.Drawing.Point(10, 12)
+        Me._mfrCodeLabel.Size = New System.Drawing.Size(180, 20)
+        Me._mfrCodeLabel.Text = "Manufacturer code"
+        Me._tagDataTabPage.Controls.Add(Me._mfrCodeLabel)
         '
-        'PortTextBox2
+        '_mfrCodeTextBox
         '
-        Me.PortTextBox2.Name = "PortTextBox2"
-        Me.PortTextBox2.Location = New System.Drawing.Point(200, 10)
-        Me.PortTextBox2.Size = New System.Drawing.Size(80, 20)
-        Me.PortTextBox2.ReadOnly = True
-        Me.PrinterTabPage.Controls.Add(Me.PortTextBox2)
+        Me._mfrCodeTextBox.Name = "_mfrCodeTextBox"
+        Me._mfrCodeTextBox.Location = New System.Drawing.Point(200, 10)
+        Me._mfrCodeTextBox.Size = New System.Drawing.Size(80, 20)
+        Me._mfrCodeTextBox.ReadOnly = True
+        Me._tagDataTabPage.Controls.Add(Me._mfrCodeTextBox)
         '
-        'PrinterNameLabel
+        '_plantCodeLabel
         '
-        Me.PrinterNameLabel.Name = "PrinterNameLabel"
-        Me.PrinterNameLabel.Location = New System.Drawing.Point(10, 42)
-        Me.PrinterNameLabel.Size = New System.Drawing.Size(180, 20)
-        Me.PrinterNameLabel.Text = "Plant code"
-        Me.PrinterTabPage.Controls.Add(Me.PrinterNameLabel)
+        Me._plantCodeLabel.Name = "_plantCodeLabel"
+        Me._plantCodeLabel.Location = New System.Drawing.Point(10, 42)
+        Me._plantCodeLabel.Size = New System.Drawing.Size(180, 20)
+        Me._plantCodeLabel.Text = "Plant code"
+        Me._tagDataTabPage.Controls.Add(Me._plantCodeLabel)
         '
-        'DescriptionTextBox
+        '_plantCodeTextBox
         '
-        Me.DescriptionTextBox.Name = "DescriptionTextBox"
-        Me.DescriptionTextBox.Location = New System.Drawing.Point(200, 40)
-        Me.DescriptionTextBox.Size = New System.Drawing.Size(80, 20)
-        Me.PrinterTabPage.Controls.Add(Me.DescriptionTextBox)
+        Me._plantCodeTextBox.Name = "_plantCodeTextBox"
+        Me._plantCodeTextBox.Location = New System.Drawing.Point(200, 40)
+        Me._plantCodeTextBox.Size = New System.Drawing.Size(80, 20)
+        Me._tagDataTabPage.Controls.Add(Me._plantCodeTextBox)
         '
-        'PrinterPathLabel
+        '_stationIdLabel
         '
-        Me.PrinterPathLabel.Name = "PrinterPathLabel"
-        Me.PrinterPathLabel.Location = New System.Drawing.Point(10, 72)
-        Me.PrinterPathLabel.Size = New System.Drawing.Size(180, 20)
-        Me.PrinterPathLabel.Text = "Station id"
-        Me.PrinterTabPage.Controls.Add(Me.PrinterPathLabel)
+        Me._stationIdLabel.Name = "_stationIdLabel"
+        Me._stationIdLabel.Location = New System.Drawing.Point(10, 72)
+        Me._stationIdLabel.Size = New System.Drawing.Size(180, 20)
+        Me._stationIdLabel.Text = "Station id"
+        Me._tagDataTabPage.Controls.Add(Me._stationIdLabel)
         '
-        'PasswordTextBox
+        '_stationIdTextBox
         '
-        Me.PasswordTextBox.Name = "PasswordTextBox"
-        Me.PasswordTextBox.Location = New System.Drawing.Point(200, 70)
-        Me.PasswordTextBox.Size = New System.Drawing.Size(80, 20)
-        Me.PrinterTabPage.Controls.Add(Me.PasswordTextBox)
+        Me._stationIdTextBox.Name = "_stationIdTextBox"
+        Me._stationIdTextBox.Location = New System.Drawing.Point(200, 70)
+        Me._stationIdTextBox.Size = New System.Drawing.Size(80, 20)
+        Me._tagDataTabPage.Controls.Add(Me._stationIdTextBox)
         '
-        'FilterLabel
+        '_filterValueLabel
         '
-        Me.FilterLabel.Name = "FilterLabel"
-        Me.FilterLabel.Location = New System.Drawing.Point(10, 102)
-        Me.FilterLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FilterLabel.Text = "Filter value"
-        Me.PrinterTabPage.Controls.Add(Me.FilterLabel)
+        Me._filterValueLabel.Name = "_filterValueLabel"
+        Me._filterValueLabel.Location = New System.Drawing.Point(10, 102)
+        Me._filterValueLabel.Size = New System.Drawing.Size(180, 20)
+        Me._filterValueLabel.Text = "Filter value"
+        Me._tagDataTabPage.Controls.Add(Me._filterValueLabel)
         '
-        'PaperSizeComboBox
+        '_filterValueComboBox
         '
-        Me.PaperSizeComboBox.Name = "PaperSizeComboBox"
-        Me.PaperSizeComboBox.Location = New System.Drawing.Point(200, 100)
-        Me.PaperSizeComboBox.Size = New System.Drawing.Size(200, 21)
-        Me.PaperSizeComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.PrinterTabPage.Controls.Add(Me.PaperSizeComboBox)
+        Me._filterValueComboBox.Name = "_filterValueComboBox"
+        Me._filterValueComboBox.Location = New System.Drawing.Point(200, 100)
+        Me._filterValueComboBox.Size = New System.Drawing.Size(200, 21)
+        Me._filterValueComboBox.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
+        Me._tagDataTabPage.Controls.Add(Me._filterValueComboBox)
         '
-        'AutoStartCheckBox
+        '_umiLabelsCheckBox
         '
-        Me.AutoStartCheckBox.Name = "AutoStartCheckBox"
-        Me.AutoStartCheckBox.Location = New System.Drawing.Point(10, 132)
-        Me.AutoStartCheckBox.Size = New System.Drawing.Size(300, 22)
-        Me.AutoStartCheckBox.Text = "UMI bit set on label tags"
-        Me.PrinterTabPage.Controls.Add(Me.AutoStartCheckBox)
+        Me._umiLabelsCheckBox.Name = "_umiLabelsCheckBox"
+        Me._umiLabelsCheckBox.Location = New System.Drawing.Point(10, 132)
+        Me._umiLabelsCheckBox.Size = New System.Drawing.Size(300, 22)
+        Me._umiLabelsCheckBox.Text = "UMI bit set on label tags"
+        Me._tagDataTabPage.Controls.Add(Me._umiLabelsCheckBox)
         '
-        'DateFormatLabel
+        '_shift1StartTimeLabel
         '
-        Me.DateFormatLabel.Name = "DateFormatLabel"
-        Me.DateFormatLabel.Location = New System.Drawing.Point(10, 12)
-        Me.DateFormatLabel.Size = New System.Drawing.Size(180, 20)
-        Me.DateFormatLabel.Text = "Shift 1 start"
-        Me.DateTabPage.Controls.Add(Me.DateFormatLabel)
+        Me._shift1StartTimeLabel.Name = "_shift1StartTimeLabel"
+        Me._shift1StartTimeLabel.Location = New System.Drawing.Point(10, 12)
+        Me._shift1StartTimeLabel.Size = New System.Drawing.Size(180, 20)
+        Me._shift1StartTimeLabel.Text = "Shift 1 start"
+        Me._shiftsTabPage.Controls.Add(Me._shift1StartTimeLabel)
         '
-        'StartDatePicker
+        '_shift1StartTimePicker
         '
-        Me.StartDatePicker.Name = "StartDatePicker"
-        Me.StartDatePicker.Location = New System.Drawing.Point(200, 10)
-        Me.StartDatePicker.Size = New System.Drawing.Size(100, 20)
-        Me.StartDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
-        Me.StartDatePicker.ShowUpDown = True
-        Me.DateTabPage.Controls.Add(Me.StartDatePicker)
+        Me._shift1StartTimePicker.Name = "_shift1StartTimePicker"
+        Me._shift1StartTimePicker.Location = New System.Drawing.Point(200, 10)
+        Me._shift1StartTimePicker.Size = New System.Drawing.Size(100, 20)
+        Me._shift1StartTimePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me._shift1StartTimePicker.ShowUpDown = True
+        Me._shiftsTabPage.Controls.Add(Me._shift1StartTimePicker)
         '
-        'StartDateLabel
+        '_shift2StartTimeLabel
         '
-        Me.StartDateLabel.Name = "StartDateLabel"
-        Me.StartDateLabel.Location = New System.Drawing.Point(10, 42)
-        Me.StartDateLabel.Size = New System.Drawing.Size(180, 20)
-        Me.StartDateLabel.Text = "Shift 2 start"
-        Me.DateTabPage.Controls.Add(Me.StartDateLabel)
+        Me._shift2StartTimeLabel.Name = "_shift2StartTimeLabel"
+        Me._shift2StartTimeLabel.Location = New System.Drawing.Point(10, 42)
+        Me._shift2StartTimeLabel.Size = New System.Drawing.Size(180, 20)
+        Me._shift2StartTimeLabel.Text = "Shift 2 start"
+        Me._shiftsTabPage.Controls.Add(Me._shift2StartTimeLabel)
         '
-        'EndDatePicker
+        '_shift2StartTimePicker
         '
-        Me.EndDatePicker.Name = "EndDatePicker"
-        Me.EndDatePicker.Location = New System.Drawing.Point(200, 40)
-        Me.EndDatePicker.Size = New System.Drawing.Size(100, 20)
-        Me.EndDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
-        Me.EndDatePicker.ShowUpDown = True
-        Me.DateTabPage.Controls.Add(Me.EndDatePicker)
+        Me._shift2StartTimePicker.Name = "_shift2StartTimePicker"
+        Me._shift2StartTimePicker.Location = New System.Drawing.Point(200, 40)
+        Me._shift2StartTimePicker.Size = New System.Drawing.Size(100, 20)
+        Me._shift2StartTimePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me._shift2StartTimePicker.ShowUpDown = True
+        Me._shiftsTabPage.Controls.Add(Me._shift2StartTimePicker)
         '
-        'EndDateLabel
+        '_shift3StartTimeLabel
         '
-        Me.EndDateLabel.Name = "EndDateLabel"
-        Me.EndDateLabel.Location = New System.Drawing.Point(10, 72)
-        Me.EndDateLabel.Size = New System.Drawing.Size(180, 20)
-        Me.EndDateLabel.Text = "Shift 3 start"
-        Me.DateTabPage.Controls.Add(Me.EndDateLabel)
+        Me._shift3StartTimeLabel.Name = "_shift3StartTimeLabel"
+        Me._shift3StartTimeLabel.Location = New System.Drawing.Point(10, 72)
+        Me._shift3StartTimeLabel.Size = New System.Drawing.Size(180, 20)
+        Me._shift3StartTimeLabel.Text = "Shift 3 start"
+        Me._shiftsTabPage.Controls.Add(Me._shift3StartTimeLabel)
         '
-        'DefaultDatePicker
+        '_shift3StartTimePicker
         '
-        Me.DefaultDatePicker.Name = "DefaultDatePicker"
-        Me.DefaultDatePicker.Location = New System.Drawing.Point(200, 70)
-        Me.DefaultDatePicker.Size = New System.Drawing.Size(100, 20)
-        Me.DefaultDatePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
-        Me.DefaultDatePicker.ShowUpDown = True
-        Me.DateTabPage.Controls.Add(Me.DefaultDatePicker)
+        Me._shift3StartTimePicker.Name = "_shift3StartTimePicker"
+        Me._shift3StartTimePicker.Location = New System.Drawing.Point(200, 70)
+        Me._shift3StartTimePicker.Size = New System.Drawing.Size(100, 20)
+        Me._shift3StartTimePicker.Format = System.Windows.Forms.DateTimePickerFormat.Time
+        Me._shift3StartTimePicker.ShowUpDown = True
+        Me._shiftsTabPage.Controls.Add(Me._shift3StartTimePicker)
         '
-        'FontLabel
+        '_currentPasswordLabel
         '
-        Me.FontLabel.Name = "FontLabel"
-        Me.FontLabel.Location = New System.Drawing.Point(10, 12)
-        Me.FontLabel.Size = New System.Drawing.Size(180, 20)
-        Me.FontLabel.Text = "Current password"
-        Me.LoggingTab.Controls.Add(Me.FontLabel)
+        Me._currentPasswordLabel.Name = "_currentPasswordLabel"
+        Me._currentPasswordLabel.Location = New System.Drawing.Point(10, 12)
+        Me._currentPasswordLabel.Size = New System.Drawing.Size(180, 20)
+        Me._currentPasswordLabel.Text = "Current password"
+        Me._securityTabPage.Controls.Add(Me._currentPasswordLabel)
         '
-        'ContactTextBox
+        '_currentPasswordTextBox
         '
-        Me.ContactTextBox.Name = "ContactTextBox"
-        Me.ContactTextBox.Location = New System.Drawing.Point(200, 10)
-        Me.ContactTextBox.Size = New System.Drawing.Size(200, 20)
-        Me.ContactTextBox.UseSystemPasswordChar = True
-        Me.LoggingTab.Controls.Add(Me.ContactTextBox)
+        Me._currentPasswordTextBox.Name = "_currentPasswordTextBox"
+        Me._currentPasswordTextBox.Location = New System.Drawing.Point(200, 10)
+        Me._currentPasswordTextBox.Size = New System.Drawing.Size(200, 20)
+        Me._currentPasswordTextBox.UseSystemPasswordChar = True
+        Me._securityTabPage.Controls.Add(Me._currentPasswordTextBox)
         '
-        'MarginLabel
+        '_newPassword1Label
         '
-        Me.MarginLabel.Name = "MarginLabel"
-        Me.MarginLabel.Location = New System.Drawing.Point(10, 42)
-        Me.MarginLabel.Size = New System.Drawing.Size(180, 20)
-        Me.MarginLabel.Text = "New password"
-        Me.LoggingTab.Controls.Add(Me.MarginLabel)
+        Me._newPassword1Label.Name = "_newPassword1Label"
+        Me._newPassword1Label.Location = New System.Drawing.Point(10, 42)
+        Me._newPassword1Label.Size = New System.Drawing.Size(180, 20)
+        Me._newPassword1Label.Text = "New password"
+        Me._securityTabPage.Controls.Add(Me._newPassword1Label)
         '
-        'MarginTextBox
+        '_newPassword1TextBox
         '
-        Me.MarginTextBox.Name = "MarginTextBox"
-        Me.MarginTextBox.Location = New System.Drawing.Point(200, 40)
-        Me.MarginTextBox.Size = New System.Drawing.Size(200, 20)
-        Me.MarginTextBox.UseSystemPasswordChar = True
-        Me.LoggingTab.Controls.Add(Me.MarginTextBox)
+        Me._newPassword1TextBox.Name = "_newPassword1TextBox"
+        Me._newPassword1TextBox.Location = New System.Drawing.Point(200, 40)
+        Me._newPassword1TextBox.Size = New System.Drawing.Size(200, 20)
+        Me._newPassword1TextBox.UseSystemPasswordChar = True
+        Me._securityTabPage.Controls.Add(Me._newPassword1TextBox)
         '
-        'ScaleLabel
+        '_newPassword2Label
         '
-        Me.ScaleLabel.Name = "ScaleLabel"
-        Me.ScaleLabel.Location = New System.Drawing.Point(10, 72)
-        Me.ScaleLabel.Size = New System.Drawing.Size(180, 20)
-        Me.ScaleLabel.Text = "Confirm new password"
-        Me.LoggingTab.Controls.Add(Me.ScaleLabel)
+        Me._newPassword2Label.Name = "_newPassword2Label"
+        Me._newPassword2Label.Location = New System.Drawing.Point(10, 72)
+        Me._newPassword2Label.Size = New System.Drawing.Size(180, 20)
+        Me._newPassword2Label.Text = "Confirm new password"
+        Me._securityTabPage.Controls.Add(Me._newPassword2Label)
         '
-        'PrinterNameConfirmTextBox
+        '_newPassword2TextBox
         '
-        Me.PrinterNameConfirmTextBox.Name = "PrinterNameConfirmTextBox"
-        Me.PrinterNameConfirmTextBox.Location = New System.Drawing.Point(200, 70)
-        Me.PrinterNameConfirmTextBox.Size = New System.Drawing.Size(200, 20)
-        Me.PrinterNameConfirmTextBox.UseSystemPasswordChar = True
-        Me.LoggingTab.Controls.Add(Me.PrinterNameConfirmTextBox)
+        Me._newPassword2TextBox.Name = "_newPassword2TextBox"
+        Me._newPassword2TextBox.Location = New System.Drawing.Point(200, 70)
+        Me._newPassword2TextBox.Size = New System.Drawing.Size(200, 20)
+        Me._newPassword2TextBox.UseSystemPasswordChar = True
+        Me._securityTabPage.Controls.Add(Me._newPassword2TextBox)
         '
-        'ChooseFontButton
+        '_setNewPasswordButton
         '
-        Me.ChooseFontButton.Name = "ChooseFontButton"
-        Me.ChooseFontButton.Location = New System.Drawing.Point(200, 100)
-        Me.ChooseFontButton.Size = New System.Drawing.Size(200, 28)
-        Me.ChooseFontButton.Text = "Change password"
-        Me.LoggingTab.Controls.Add(Me.ChooseFontButton)
+        Me._setNewPasswordButton.Name = "_setNewPasswordButton"
+        Me._setNewPasswordButton.Location = New System.Drawing.Point(200, 100)
+        Me._setNewPasswordButton.Size = New System.Drawing.Size(200, 28)
+        Me._setNewPasswordButton.Text = "Change password"
+        Me._securityTabPage.Controls.Add(Me._setNewPasswordButton)
         '
-        'SaveButton
+        '_okButton
         '
-        Me.SaveButton.Name = "SaveButton"
-        Me.SaveButton.Location = New System.Drawing.Point(520, 430)
-        Me.SaveButton.Size = New System.Drawing.Size(90, 32)
-        Me.SaveButton.Text = "OK"
+        Me._okButton.Name = "_okButton"
+        Me._okButton.Location = New System.Drawing.Point(520, 430)
+        Me._okButton.Size = New System.Drawing.Size(90, 32)
+        Me._okButton.Text = "OK"
         '
-        'CancelButton
+        '_cancelButton
         '
-        Me.CancelButton.Name = "CancelButton"
-        Me.CancelButton.Location = New System.Drawing.Point(620, 430)
-        Me.CancelButton.Size = New System.Drawing.Size(90, 32)
-        Me.CancelButton.Text = "Cancel"
+        Me._cancelButton.Name = "_cancelButton"
+        Me._cancelButton.Location = New System.Drawing.Point(620, 430)
+        Me._cancelButton.Size = New System.Drawing.Size(90, 32)
+        Me._cancelButton.Text = "Cancel"
         '
-        'BrowseFileDialog
+        '_ofdItemNumbersDialog
         '
-        Me.BrowseFileDialog.Filter = "Item files (*.csv)|*.csv|All files (*.*)|*.*"
+        Me._ofdItemNumbersDialog.Filter = "Item files (*.csv)|*.csv|All files (*.*)|*.*"
         AddHandler Me.Load, AddressOf Me.OnOptionsLoad
-        AddHandler Me.SaveButton.Click, AddressOf Me.BtnOkClick
-        AddHandler Me.CancelButton.Click, AddressOf Me.BtnCancelClick
-        AddHandler Me.TestButton.Click, AddressOf Me.BtnTestClick
-        AddHandler Me.ChooseFontButton.Click, AddressOf Me.BtnChangePasswordClick
-        AddHandler Me.ApplyButton2.Click, AddressOf Me.OnApplyClick
-        AddHandler Me.AddPrinterButton.Click, AddressOf Me.OnDecrementCopiesClick
-        AddHandler Me.RemovePrinterButton.Click, AddressOf Me.OnIncrementCopiesClick
-        AddHandler Me.DateBrowseButton.Click, AddressOf Me.OnBrowseClick
-        AddHandler Me.ApplyButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.OkButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.LogBrowseButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.BrowseButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.FilterAddButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.FilterRemoveButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.PrinterBrowseButton.Click, AddressOf Me.OnButtonClick
-        AddHandler Me.EnableLoggingCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
-        AddHandler Me.AutoPrintCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
-        AddHandler Me.AutoStartCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
+        AddHandler Me._okButton.Click, AddressOf Me.BtnOkClick
+        AddHandler Me._cancelButton.Click, AddressOf Me.BtnCancelClick
+        AddHandler Me._sqlTestButton.Click, AddressOf Me.BtnTestClick
+        AddHandler Me._setNewPasswordButton.Click, AddressOf Me.BtnChangePasswordClick
+        AddHandler Me._rfidPingButton.Click, AddressOf Me.OnApplyClick
+        AddHandler Me._downActivityTimeoutButton.Click, AddressOf Me.OnDecrementCopiesClick
+        AddHandler Me._upActivityTimeoutButton.Click, AddressOf Me.OnIncrementCopiesClick
+        AddHandler Me._ofdButton.Click, AddressOf Me.OnBrowseClick
+        AddHandler Me._generalButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._xPortalButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._databaseButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._zebraButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._tagDataButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._shiftsButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._securityButton.Click, AddressOf Me.OnButtonClick
+        AddHandler Me._palletIdMandatoryCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
+        AddHandler Me._runInSaModeCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
+        AddHandler Me._umiLabelsCheckBox.CheckedChanged, AddressOf Me.OnCheckBoxChanged
         '
         'frmOptions
         '
         Me.ClientSize = New System.Drawing.Size(720, 472)
-        Me.Controls.Add(Me.PrinterLabel)
-        Me.Controls.Add(Me.ServerLabel)
-        Me.Controls.Add(Me.ButtonLayoutPanel)
-        Me.Controls.Add(Me.MainTabControl)
-        Me.Controls.Add(Me.SaveButton)
-        Me.Controls.Add(Me.CancelButton)
+        Me.Controls.Add(Me._optionNameLabel)
+        Me.Controls.Add(Me._separatorLabel)
+        Me.Controls.Add(Me._menuTableLayoutPanel)
+        Me.Controls.Add(Me._panelsTabControl)
+        Me.Controls.Add(Me._okButton)
+        Me.Controls.Add(Me._cancelButton)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Name = "frmOptions"

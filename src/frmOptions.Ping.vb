@@ -43,12 +43,12 @@ Partial Public Class frmOptions
    End Sub
 
    Private Sub OnBrowseClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
-      With BrowseFileDialog
+      With _ofdItemNumbersDialog
          ' The dialog opens on the current text. The text is replaced only on OK, so Cancel keeps
          ' the old value.
-         .FileName = BarcodeTextBox.Text
+         .FileName = _fileLocationTextBox.Text
          If .ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            BarcodeTextBox.Text = .FileName
+            _fileLocationTextBox.Text = .FileName
          End If
       End With
    End Sub

@@ -8,26 +8,26 @@ Partial Public Class frmOptions
     ''' throws, such as CByte on a SelectedIndex of -1 or above 255, Save is skipped.
     ''' </summary>
     Private Sub SaveSettings()
-        Holders.InstanceHolder11.Invoke(My.Settings, HostTextBox2.Text)
-        Holders.SharedHolder051.Invoke(My.Settings, FileExtensionTextBox.Text)
-        Holders.StaticHolder071.Invoke(My.Settings, Holders.InternalHolder026.InvokeStatic(Holders.InstanceHolder135.InvokeStatic(CopiesSpinEdit.Value)))
-        Holders.SharedHolder101.Invoke(My.Settings, EnableLoggingCheckBox.Checked)
-        Holders.SharedHolder085.Invoke(My.Settings, AutoPrintCheckBox.Checked)
-        Holders.InstanceHolder84.Invoke(My.Settings, AutoStartCheckBox.Checked)
-        Holders.SelfHolder104.Invoke(My.Settings, Holders.InstanceHolder035.Invoke(BarcodeTextBox.Text))
-        Holders.SharedSlot129.Invoke(My.Settings, CByte(PaperSizeComboBox.SelectedIndex))
-        Holders.InstanceHolder33.Invoke(My.Settings, Holders.InstanceHolder66.InvokeStatic(DescriptionTextBox.Text))
-        Holders.InstanceHolder1242.Invoke(My.Settings, Holders.InstanceHolder66.InvokeStatic(PasswordTextBox.Text))
+        Holders.InstanceHolder11.Invoke(My.Settings, _hostIpAddressTextBox.Text)
+        Holders.SharedHolder051.Invoke(My.Settings, _stationNameTextBox.Text)
+        Holders.StaticHolder071.Invoke(My.Settings, Holders.InternalHolder026.InvokeStatic(Holders.InstanceHolder135.InvokeStatic(_scanTimeSpinEdit.Value)))
+        Holders.SharedHolder101.Invoke(My.Settings, _palletIdMandatoryCheckBox.Checked)
+        Holders.SharedHolder085.Invoke(My.Settings, _runInSaModeCheckBox.Checked)
+        Holders.InstanceHolder84.Invoke(My.Settings, _umiLabelsCheckBox.Checked)
+        Holders.SelfHolder104.Invoke(My.Settings, Holders.InstanceHolder035.Invoke(_fileLocationTextBox.Text))
+        Holders.SharedSlot129.Invoke(My.Settings, CByte(_filterValueComboBox.SelectedIndex))
+        Holders.InstanceHolder33.Invoke(My.Settings, Holders.InstanceHolder66.InvokeStatic(_plantCodeTextBox.Text))
+        Holders.InstanceHolder1242.Invoke(My.Settings, Holders.InstanceHolder66.InvokeStatic(_stationIdTextBox.Text))
 
-        Holders.InstanceHolder77.Invoke(My.Settings, TrimToMinutes(StartDatePicker.Value.TimeOfDay))
-        Holders.SharedHolder021.Invoke(My.Settings, TrimToMinutes(EndDatePicker.Value.TimeOfDay))
-        Holders.InstanceHolder1182.Invoke(My.Settings, TrimToMinutes(DefaultDatePicker.Value.TimeOfDay))
+        Holders.InstanceHolder77.Invoke(My.Settings, TrimToMinutes(_shift1StartTimePicker.Value.TimeOfDay))
+        Holders.SharedHolder021.Invoke(My.Settings, TrimToMinutes(_shift2StartTimePicker.Value.TimeOfDay))
+        Holders.InstanceHolder1182.Invoke(My.Settings, TrimToMinutes(_shift3StartTimePicker.Value.TimeOfDay))
 
-        Holders.SharedHolder013.Invoke(My.Settings, LabelTextBox.Text)
-        Holders.SharedHolder006.Invoke(My.Settings, Holders.TextConverter.InvokeStatic(DatabaseTextBox.Text))
-        Holders.InstanceHolder142.Invoke(My.Settings, Holders.SelfHolder140.InvokeStatic(FourthTextBox.Text))
-        Holders.InstanceHolder83.Invoke(My.Settings, PrinterComboBox.Text)
-        Holders.SharedHolder046.Invoke(My.Settings, Holders.InstanceHolder035.Invoke(HostAddressTextBox.Text))
+        Holders.SharedHolder013.Invoke(My.Settings, _speedwayIpAddressTextBox.Text)
+        Holders.SharedHolder006.Invoke(My.Settings, Holders.TextConverter.InvokeStatic(_rfidPowerTextBox.Text))
+        Holders.InstanceHolder142.Invoke(My.Settings, Holders.SelfHolder140.InvokeStatic(_rxSensitivityTextBox.Text))
+        Holders.InstanceHolder83.Invoke(My.Settings, _zebraPrinterPortComboBox.Text)
+        Holders.SharedHolder046.Invoke(My.Settings, Holders.InstanceHolder035.Invoke(_sqlConnectionStringTextBox.Text))
         My.Settings.Save()
 
     End Sub
@@ -37,7 +37,7 @@ Partial Public Class frmOptions
 
         ' The page name is a fixed prefix plus the button name from a fixed position. Each button
         ' and its page must share that suffix, and GetTabKey builds the reverse lookup.
-        Dim tpSelected As TabPage = TryCast(Me.FindControlByName(MainTabControl, Holders.ResourceStrings.ReadString(12954) & Mid(cButton.Name, Holders.ResourceBlob.ReadInt(9464))), TabPage)
+        Dim tpSelected As TabPage = TryCast(Me.FindControlByName(_panelsTabControl, Holders.ResourceStrings.ReadString(12954) & Mid(cButton.Name, Holders.ResourceBlob.ReadInt(9464))), TabPage)
         ShowTab(tpSelected, cButton)
     End Sub
 
@@ -47,15 +47,15 @@ Partial Public Class frmOptions
         ' Reselecting the page already shown changes nothing, so the header label is only
         ' rewritten when the page actually changes.
         If Not tpSelected.Equals(_pendingTabPage) Then
-            Me.MainTabControl.SelectedTab = tpSelected
+            Me._panelsTabControl.SelectedTab = tpSelected
             _pendingTabPage = tpSelected
             ' When the call did not come from a button, the matching side button is looked up from
             ' the page name.
-            If cButton Is Nothing Then cButton = Me.FindButton(ButtonLayoutPanel, GetTabKey(tpSelected))
+            If cButton Is Nothing Then cButton = Me.FindButton(_menuTableLayoutPanel, GetTabKey(tpSelected))
             If cButton IsNot Nothing Then
-                Me.PrinterLabel.Text = cButton.Text & Holders.ResourceStrings.ReadString(12961)
+                Me._optionNameLabel.Text = cButton.Text & Holders.ResourceStrings.ReadString(12961)
             Else
-                Me.PrinterLabel.Text = Holders.ResourceStrings.ReadString(12978)
+                Me._optionNameLabel.Text = Holders.ResourceStrings.ReadString(12978)
             End If
         End If
     End Sub
@@ -105,9 +105,9 @@ Partial Public Class frmOptions
     End Sub
 
     Private Sub HighlightButton(ByVal cOptions As Button)
-        ' Every child of ButtonLayoutPanel must be a Button, or this loop throws
+        ' Every child of _menuTableLayoutPanel must be a Button, or this loop throws
         ' InvalidCastException.
-        For Each cCmd As Button In ButtonLayoutPanel.Controls
+        For Each cCmd As Button In _menuTableLayoutPanel.Controls
             cCmd.BackColor = Holders.StaticHolder044.InvokeStatic()
         Next cCmd
         ' A sender that is not a Button only resets the colours and shows no page.
@@ -146,32 +146,32 @@ Partial Public Class frmOptions
     End Function
 
     Private Sub OnIncrementCopiesClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim dNext As Decimal = CopiesSpinEdit.Value + Decimal.One
+        Dim dNext As Decimal = _scanTimeSpinEdit.Value + Decimal.One
         ' Past the limit the value wraps to MinValue rather than clamping, so repeated clicks
         ' cycle through the range.
-        If Decimal.Compare(dNext, CopiesSpinEdit.Properties.MaxValue) > Holders.ResourceBlob.ReadInt(9508) Then
-            CopiesSpinEdit.Value = CopiesSpinEdit.Properties.MinValue
+        If Decimal.Compare(dNext, _scanTimeSpinEdit.Properties.MaxValue) > Holders.ResourceBlob.ReadInt(9508) Then
+            _scanTimeSpinEdit.Value = _scanTimeSpinEdit.Properties.MinValue
         Else
-            CopiesSpinEdit.Value = dNext
+            _scanTimeSpinEdit.Value = dNext
         End If
     End Sub
 
     Private Sub OnDecrementCopiesClick(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim dNext As Decimal = CopiesSpinEdit.Value - Decimal.One
+        Dim dNext As Decimal = _scanTimeSpinEdit.Value - Decimal.One
         ' Mirrors the increment: stepping below the limit wraps to MaxValue.
-        If Decimal.Compare(dNext, CopiesSpinEdit.Properties.MinValue) < Holders.ResourceBlob.ReadInt(9512) Then
-            CopiesSpinEdit.Value = CopiesSpinEdit.Properties.MaxValue
+        If Decimal.Compare(dNext, _scanTimeSpinEdit.Properties.MinValue) < Holders.ResourceBlob.ReadInt(9512) Then
+            _scanTimeSpinEdit.Value = _scanTimeSpinEdit.Properties.MaxValue
         Else
-            CopiesSpinEdit.Value = dNext
+            _scanTimeSpinEdit.Value = dNext
         End If
     End Sub
 
     Private Sub OnApplyClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The ping runs synchronously. If TestPingHost throws, the next line is skipped and the
         ' button keeps the state set here.
-        ApplyButton2.Enabled = Holders.ResourceBlob.ReadInt(9516) <> 0
-        Me.TestPingHost(LabelTextBox.Text)
-        ApplyButton2.Enabled = Holders.ResourceBlob.ReadInt(9520) <> 0
+        _rfidPingButton.Enabled = Holders.ResourceBlob.ReadInt(9516) <> 0
+        Me.TestPingHost(_speedwayIpAddressTextBox.Text)
+        _rfidPingButton.Enabled = Holders.ResourceBlob.ReadInt(9520) <> 0
     End Sub
 
 End Class
