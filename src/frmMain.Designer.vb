@@ -6,57 +6,81 @@ Partial Class frmMain
     Friend WithEvents SecondTabPage As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents MenuButton As System.Windows.Forms.Button
     Friend WithEvents ButtonContextMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents RowContextMenuCopyItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents RowContextMenuSeparator As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents RowContextMenuDeleteItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSep1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuExit As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents RefreshTimer2 As System.Windows.Forms.Timer
     Friend WithEvents HeaderLabel As System.Windows.Forms.Label
     Friend WithEvents BarcodeTextBox As System.Windows.Forms.TextBox
     Friend WithEvents CopiesTextBox As System.Windows.Forms.TextBox
     Friend WithEvents CopiesLabel As System.Windows.Forms.Label
     Friend WithEvents PalletReportIdTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PrinterNameLabel As System.Windows.Forms.Label
-    Friend WithEvents ItemNumberTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents PaperSizeLabel As System.Windows.Forms.Label
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents txtPortalQuantity As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents ExpectedItemNumberTextBox As System.Windows.Forms.TextBox
-    Friend WithEvents StatusCaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents DetailTabControl As DevExpress.XtraTab.XtraTabControl
     Friend WithEvents DetailFirstTabPage As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents DetailSecondTabPage As DevExpress.XtraTab.XtraTabPage
     Friend WithEvents DetailPanel As System.Windows.Forms.Panel
-    Friend WithEvents DetailSaveButton As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents KeypadPanel As System.Windows.Forms.Panel
-    Friend WithEvents ButtonContinue As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents ButtonReprint As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPrintStart As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents pnlPrintStatus As System.Windows.Forms.Panel
+    Friend WithEvents btnPrintCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPrintPause As DevExpress.XtraEditors.SimpleButton
     Friend WithEvents ProgressCaptionLabel As System.Windows.Forms.Label
     Friend WithEvents PrintProgressBar As DevExpress.XtraEditors.ProgressBarControl
     Friend WithEvents DescriptionLabel As System.Windows.Forms.Label
     Friend WithEvents LayoutPanel As System.Windows.Forms.TableLayoutPanel
-    Friend WithEvents JobIdLabel As System.Windows.Forms.Label
-    Friend WithEvents JobStatusLabel As System.Windows.Forms.Label
-    Friend WithEvents JobDateLabel As System.Windows.Forms.Label
-    Friend WithEvents JobPanel As System.Windows.Forms.Panel
+    Friend WithEvents lblReaderStatus As System.Windows.Forms.Label
+    Friend WithEvents lblPrinterStatus As System.Windows.Forms.Label
+    Friend WithEvents lblHostStatus As System.Windows.Forms.Label
+    Friend WithEvents pnlObsInfo As System.Windows.Forms.Panel
     Friend WithEvents GridPallets As System.Windows.Forms.DataGridView
-    Friend WithEvents JobIdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents JobNameColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents JobStatusColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents QueueGrid As System.Windows.Forms.DataGridView
-    Friend WithEvents QueueIdColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents QueueStateColumn As System.Windows.Forms.DataGridViewTextBoxColumn
-    Friend WithEvents LabelTotalCount As System.Windows.Forms.Label
-    Friend WithEvents QueueTotalLabel As System.Windows.Forms.Label
-    Friend WithEvents LabelTotalQty As System.Windows.Forms.Label
-    Friend WithEvents QueueUpdatedLabel As System.Windows.Forms.Label
-    Friend WithEvents ConnectionLabel As System.Windows.Forms.Label
+    Friend WithEvents colItemNumberDGV As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colDescriptionDGV As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colQuantityDGV As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvBadTags As System.Windows.Forms.DataGridView
+    Friend WithEvents colTagId As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents colFailReason As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents lblCurBadTags As System.Windows.Forms.Label
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents lblExpectedQty As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents lblCurGoodTags As System.Windows.Forms.Label
     Friend WithEvents FooterLabelOne As System.Windows.Forms.Label
-    Friend WithEvents FooterLabelTwo As System.Windows.Forms.Label
+    Friend WithEvents lblCurrentShift As System.Windows.Forms.Label
     Friend WithEvents FooterLabelThree As System.Windows.Forms.Label
     Friend WithEvents BusyPanel As System.Windows.Forms.Panel
-    Friend WithEvents FooterVersionLabel As System.Windows.Forms.Label
+    Friend WithEvents lblIcon As System.Windows.Forms.Label
     Friend WithEvents IconImageList As System.Windows.Forms.ImageList
-    Friend WithEvents ButtonThirdChoice As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents ButtonSecondChoice As DevExpress.XtraEditors.SimpleButton
-    Friend WithEvents ButtonFirstChoice As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPrintStatusOK As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPrintStatusCancel As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPrintStatusResume As DevExpress.XtraEditors.SimpleButton
+    Friend WithEvents btnPortalStartScan As System.Windows.Forms.Button
+    Friend WithEvents StopScanButton As System.Windows.Forms.Button
+    Friend WithEvents CaptionLabel As System.Windows.Forms.Label
+    Friend WithEvents lblScanTimeRemainingValue As System.Windows.Forms.Label
+    Friend WithEvents ScanTabPage As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents PortalCancelButton As System.Windows.Forms.Button
+    Friend WithEvents PortalRescanButton As System.Windows.Forms.Button
+    Friend WithEvents FinishMessageLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents FinishTabPage As DevExpress.XtraTab.XtraTabPage
+    Friend WithEvents InstructionLabel As DevExpress.XtraEditors.LabelControl
+    Friend WithEvents FinishSendPalletButton As System.Windows.Forms.Button
+    Friend WithEvents InitializationWorker As System.ComponentModel.BackgroundWorker
+    Friend WithEvents RfidScanTimeoutTimer As System.Windows.Forms.Timer
+    Friend WithEvents ScanCountDownTimer As System.Windows.Forms.Timer
+    Friend WithEvents LoadingPanel As DevExpress.XtraWaitForm.ProgressPanel
+    Private WithEvents PortalQuantityButton As System.Windows.Forms.Button
+    Friend WithEvents PortalDescriptionLabel As System.Windows.Forms.Label
+    Friend WithEvents PalletWorker As System.ComponentModel.BackgroundWorker
+    Private WithEvents PrinterQtyButton As System.Windows.Forms.Button
+    Friend WithEvents KeyboardButtonPrimary As RenleTro.OnScreenKeyboardButton
+    Friend WithEvents KeyboardButtonSecondary As RenleTro.OnScreenKeyboardButton
+    Private WithEvents PalletIdKeyboardButton As System.Windows.Forms.Button
+    Friend WithEvents FinishCancelScanButton As System.Windows.Forms.Button
+    Friend WithEvents lblVersion As System.Windows.Forms.Label
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
@@ -72,25 +96,25 @@ Partial Class frmMain
         Me.PrinterQtyButton = New System.Windows.Forms.Button()
         Me.DescriptionLabel = New System.Windows.Forms.Label()
         Me.DetailPanel = New System.Windows.Forms.Panel()
-        Me.DetailSaveButton = New DevExpress.XtraEditors.SimpleButton()
-        Me.KeypadPanel = New System.Windows.Forms.Panel()
+        Me.btnPrintStart = New DevExpress.XtraEditors.SimpleButton()
+        Me.pnlPrintStatus = New System.Windows.Forms.Panel()
         Me.ProgressCaptionLabel = New System.Windows.Forms.Label()
         Me.PrintProgressBar = New DevExpress.XtraEditors.ProgressBarControl()
-        Me.ButtonReprint = New DevExpress.XtraEditors.SimpleButton()
-        Me.ButtonContinue = New DevExpress.XtraEditors.SimpleButton()
+        Me.btnPrintPause = New DevExpress.XtraEditors.SimpleButton()
+        Me.btnPrintCancel = New DevExpress.XtraEditors.SimpleButton()
         Me.BusyPanel = New System.Windows.Forms.Panel()
-        Me.FooterVersionLabel = New System.Windows.Forms.Label()
+        Me.lblIcon = New System.Windows.Forms.Label()
         Me.FooterLabelThree = New System.Windows.Forms.Label()
-        Me.ButtonFirstChoice = New DevExpress.XtraEditors.SimpleButton()
-        Me.ButtonSecondChoice = New DevExpress.XtraEditors.SimpleButton()
-        Me.ButtonThirdChoice = New DevExpress.XtraEditors.SimpleButton()
-        Me.StatusCaptionLabel = New System.Windows.Forms.Label()
+        Me.btnPrintStatusResume = New DevExpress.XtraEditors.SimpleButton()
+        Me.btnPrintStatusCancel = New DevExpress.XtraEditors.SimpleButton()
+        Me.btnPrintStatusOK = New DevExpress.XtraEditors.SimpleButton()
+        Me.Label4 = New System.Windows.Forms.Label()
         Me.ExpectedItemNumberTextBox = New System.Windows.Forms.TextBox()
         Me.KeyboardButtonSecondary = New RenleTro.OnScreenKeyboardButton()
-        Me.PaperSizeLabel = New System.Windows.Forms.Label()
-        Me.ItemNumberTextBox = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.txtPortalQuantity = New System.Windows.Forms.TextBox()
         Me.PortalQuantityButton = New System.Windows.Forms.Button()
-        Me.PrinterNameLabel = New System.Windows.Forms.Label()
+        Me.Label5 = New System.Windows.Forms.Label()
         Me.PalletReportIdTextBox = New System.Windows.Forms.TextBox()
         Me.PalletIdKeyboardButton = New System.Windows.Forms.Button()
         Me.PortalDescriptionLabel = New System.Windows.Forms.Label()
@@ -100,9 +124,9 @@ Partial Class frmMain
         Me.FinishTabPage = New DevExpress.XtraTab.XtraTabPage()
         Me.DetailSecondTabPage = New DevExpress.XtraTab.XtraTabPage()
         Me.InstructionLabel = New DevExpress.XtraEditors.LabelControl()
-        Me.ButtonClear = New System.Windows.Forms.Button()
+        Me.btnPortalStartScan = New System.Windows.Forms.Button()
         Me.CaptionLabel = New System.Windows.Forms.Label()
-        Me.ElapsedLabel = New System.Windows.Forms.Label()
+        Me.lblScanTimeRemainingValue = New System.Windows.Forms.Label()
         Me.StopScanButton = New System.Windows.Forms.Button()
         Me.PortalCancelButton = New System.Windows.Forms.Button()
         Me.FinishMessageLabel = New DevExpress.XtraEditors.LabelControl()
@@ -110,47 +134,47 @@ Partial Class frmMain
         Me.PortalRescanButton = New System.Windows.Forms.Button()
         Me.FinishCancelScanButton = New System.Windows.Forms.Button()
         Me.LoadingPanel = New DevExpress.XtraWaitForm.ProgressPanel()
-        Me.JobPanel = New System.Windows.Forms.Panel()
+        Me.pnlObsInfo = New System.Windows.Forms.Panel()
         Me.GridPallets = New System.Windows.Forms.DataGridView()
-        Me.JobIdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.JobNameColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.JobStatusColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.QueueGrid = New System.Windows.Forms.DataGridView()
-        Me.QueueIdColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.QueueStateColumn = New System.Windows.Forms.DataGridViewTextBoxColumn()
-        Me.QueueUpdatedLabel = New System.Windows.Forms.Label()
-        Me.LabelTotalQty = New System.Windows.Forms.Label()
-        Me.QueueTotalLabel = New System.Windows.Forms.Label()
-        Me.ConnectionLabel = New System.Windows.Forms.Label()
+        Me.colItemNumberDGV = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colDescriptionDGV = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colQuantityDGV = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.dgvBadTags = New System.Windows.Forms.DataGridView()
+        Me.colTagId = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.colFailReason = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.lblExpectedQty = New System.Windows.Forms.Label()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.lblCurGoodTags = New System.Windows.Forms.Label()
         Me.FooterLabelOne = New System.Windows.Forms.Label()
-        Me.LabelTotalCount = New System.Windows.Forms.Label()
+        Me.lblCurBadTags = New System.Windows.Forms.Label()
         Me.LayoutPanel = New System.Windows.Forms.TableLayoutPanel()
         Me.MenuButton = New System.Windows.Forms.Button()
-        Me.JobIdLabel = New System.Windows.Forms.Label()
-        Me.JobStatusLabel = New System.Windows.Forms.Label()
-        Me.JobDateLabel = New System.Windows.Forms.Label()
-        Me.FooterLabelTwo = New System.Windows.Forms.Label()
-        Me.TimeLabel = New System.Windows.Forms.Label()
+        Me.lblReaderStatus = New System.Windows.Forms.Label()
+        Me.lblPrinterStatus = New System.Windows.Forms.Label()
+        Me.lblHostStatus = New System.Windows.Forms.Label()
+        Me.lblCurrentShift = New System.Windows.Forms.Label()
+        Me.lblVersion = New System.Windows.Forms.Label()
         Me.ButtonContextMenu = New System.Windows.Forms.ContextMenuStrip(Me._components)
-        Me.RowContextMenuCopyItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.RowContextMenuSeparator = New System.Windows.Forms.ToolStripSeparator()
-        Me.RowContextMenuDeleteItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuOptions = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuSep1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuExit = New System.Windows.Forms.ToolStripMenuItem()
         Me.IconImageList = New System.Windows.Forms.ImageList(Me._components)
         Me.RefreshTimer2 = New System.Windows.Forms.Timer(Me._components)
-        Me.RefreshTimer = New System.Windows.Forms.Timer(Me._components)
-        Me.ElapsedTimer = New System.Windows.Forms.Timer(Me._components)
+        Me.RfidScanTimeoutTimer = New System.Windows.Forms.Timer(Me._components)
+        Me.ScanCountDownTimer = New System.Windows.Forms.Timer(Me._components)
         Me.InitializationWorker = New System.ComponentModel.BackgroundWorker()
         Me.PalletWorker = New System.ComponentModel.BackgroundWorker()
         Me.SuspendLayout()
         '
         'ButtonContextMenu
         '
-        Me.RowContextMenuCopyItem.Text = "Options"
-        Me.RowContextMenuDeleteItem.Text = "Exit"
-        Me.ButtonContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RowContextMenuCopyItem, Me.RowContextMenuSeparator, Me.RowContextMenuDeleteItem})
+        Me.mnuOptions.Text = "Options"
+        Me.mnuExit.Text = "Exit"
+        Me.ButtonContextMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuOptions, Me.mnuSep1, Me.mnuExit})
         Me.IconImageList.Images.AddRange(New System.Drawing.Image() {System.Drawing.SystemIcons.Information.ToBitmap(), System.Drawing.SystemIcons.Warning.ToBitmap(), System.Drawing.SystemIcons.Error.ToBitmap(), System.Drawing.SystemIcons.Question.ToBitmap()})
         Me.RefreshTimer2.Interval = 500
-        Me.ElapsedTimer.Interval = 1000
+        Me.ScanCountDownTimer.Interval = 1000
         Me.PalletWorker.WorkerReportsProgress = True
         Me.InitializationWorker.WorkerReportsProgress = True
         '
@@ -231,49 +255,49 @@ Partial Class frmMain
         Me.DetailPanel.Size = New System.Drawing.Size(200, 50)
         Me.FirstTabPage.Controls.Add(Me.DetailPanel)
         '
-        'DetailSaveButton
+        'btnPrintStart
         '
-        Me.DetailSaveButton.Name = "DetailSaveButton"
-        Me.DetailSaveButton.Text = "Print"
-        Me.DetailSaveButton.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.DetailPanel.Controls.Add(Me.DetailSaveButton)
+        Me.btnPrintStart.Name = "btnPrintStart"
+        Me.btnPrintStart.Text = "Print"
+        Me.btnPrintStart.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.DetailPanel.Controls.Add(Me.btnPrintStart)
         '
-        'KeypadPanel
+        'pnlPrintStatus
         '
-        Me.KeypadPanel.Name = "KeypadPanel"
-        Me.KeypadPanel.Location = New System.Drawing.Point(20, 200)
-        Me.KeypadPanel.Size = New System.Drawing.Size(600, 120)
-        Me.FirstTabPage.Controls.Add(Me.KeypadPanel)
+        Me.pnlPrintStatus.Name = "pnlPrintStatus"
+        Me.pnlPrintStatus.Location = New System.Drawing.Point(20, 200)
+        Me.pnlPrintStatus.Size = New System.Drawing.Size(600, 120)
+        Me.FirstTabPage.Controls.Add(Me.pnlPrintStatus)
         '
         'ProgressCaptionLabel
         '
         Me.ProgressCaptionLabel.Name = "ProgressCaptionLabel"
         Me.ProgressCaptionLabel.Location = New System.Drawing.Point(10, 10)
         Me.ProgressCaptionLabel.Size = New System.Drawing.Size(400, 20)
-        Me.KeypadPanel.Controls.Add(Me.ProgressCaptionLabel)
+        Me.pnlPrintStatus.Controls.Add(Me.ProgressCaptionLabel)
         '
         'PrintProgressBar
         '
         Me.PrintProgressBar.Name = "PrintProgressBar"
         Me.PrintProgressBar.Location = New System.Drawing.Point(10, 36)
         Me.PrintProgressBar.Size = New System.Drawing.Size(400, 24)
-        Me.KeypadPanel.Controls.Add(Me.PrintProgressBar)
+        Me.pnlPrintStatus.Controls.Add(Me.PrintProgressBar)
         '
-        'ButtonReprint
+        'btnPrintPause
         '
-        Me.ButtonReprint.Name = "ButtonReprint"
-        Me.ButtonReprint.Location = New System.Drawing.Point(10, 72)
-        Me.ButtonReprint.Size = New System.Drawing.Size(100, 36)
-        Me.ButtonReprint.Text = "Pause"
-        Me.KeypadPanel.Controls.Add(Me.ButtonReprint)
+        Me.btnPrintPause.Name = "btnPrintPause"
+        Me.btnPrintPause.Location = New System.Drawing.Point(10, 72)
+        Me.btnPrintPause.Size = New System.Drawing.Size(100, 36)
+        Me.btnPrintPause.Text = "Pause"
+        Me.pnlPrintStatus.Controls.Add(Me.btnPrintPause)
         '
-        'ButtonContinue
+        'btnPrintCancel
         '
-        Me.ButtonContinue.Name = "ButtonContinue"
-        Me.ButtonContinue.Location = New System.Drawing.Point(120, 72)
-        Me.ButtonContinue.Size = New System.Drawing.Size(100, 36)
-        Me.ButtonContinue.Text = "Cancel"
-        Me.KeypadPanel.Controls.Add(Me.ButtonContinue)
+        Me.btnPrintCancel.Name = "btnPrintCancel"
+        Me.btnPrintCancel.Location = New System.Drawing.Point(120, 72)
+        Me.btnPrintCancel.Size = New System.Drawing.Size(100, 36)
+        Me.btnPrintCancel.Text = "Cancel"
+        Me.pnlPrintStatus.Controls.Add(Me.btnPrintCancel)
         '
         'BusyPanel
         '
@@ -284,13 +308,13 @@ Partial Class frmMain
         Me.BusyPanel.Visible = False
         Me.FirstTabPage.Controls.Add(Me.BusyPanel)
         '
-        'FooterVersionLabel
+        'lblIcon
         '
-        Me.FooterVersionLabel.Name = "FooterVersionLabel"
-        Me.FooterVersionLabel.Location = New System.Drawing.Point(10, 10)
-        Me.FooterVersionLabel.Size = New System.Drawing.Size(40, 40)
-        Me.FooterVersionLabel.ImageList = Me.IconImageList
-        Me.BusyPanel.Controls.Add(Me.FooterVersionLabel)
+        Me.lblIcon.Name = "lblIcon"
+        Me.lblIcon.Location = New System.Drawing.Point(10, 10)
+        Me.lblIcon.Size = New System.Drawing.Size(40, 40)
+        Me.lblIcon.ImageList = Me.IconImageList
+        Me.BusyPanel.Controls.Add(Me.lblIcon)
         '
         'FooterLabelThree
         '
@@ -299,34 +323,34 @@ Partial Class frmMain
         Me.FooterLabelThree.Size = New System.Drawing.Size(520, 60)
         Me.BusyPanel.Controls.Add(Me.FooterLabelThree)
         '
-        'ButtonFirstChoice
+        'btnPrintStatusResume
         '
-        Me.ButtonFirstChoice.Name = "ButtonFirstChoice"
-        Me.ButtonFirstChoice.Location = New System.Drawing.Point(250, 80)
-        Me.ButtonFirstChoice.Size = New System.Drawing.Size(100, 36)
-        Me.BusyPanel.Controls.Add(Me.ButtonFirstChoice)
+        Me.btnPrintStatusResume.Name = "btnPrintStatusResume"
+        Me.btnPrintStatusResume.Location = New System.Drawing.Point(250, 80)
+        Me.btnPrintStatusResume.Size = New System.Drawing.Size(100, 36)
+        Me.BusyPanel.Controls.Add(Me.btnPrintStatusResume)
         '
-        'ButtonSecondChoice
+        'btnPrintStatusCancel
         '
-        Me.ButtonSecondChoice.Name = "ButtonSecondChoice"
-        Me.ButtonSecondChoice.Location = New System.Drawing.Point(360, 80)
-        Me.ButtonSecondChoice.Size = New System.Drawing.Size(100, 36)
-        Me.BusyPanel.Controls.Add(Me.ButtonSecondChoice)
+        Me.btnPrintStatusCancel.Name = "btnPrintStatusCancel"
+        Me.btnPrintStatusCancel.Location = New System.Drawing.Point(360, 80)
+        Me.btnPrintStatusCancel.Size = New System.Drawing.Size(100, 36)
+        Me.BusyPanel.Controls.Add(Me.btnPrintStatusCancel)
         '
-        'ButtonThirdChoice
+        'btnPrintStatusOK
         '
-        Me.ButtonThirdChoice.Name = "ButtonThirdChoice"
-        Me.ButtonThirdChoice.Location = New System.Drawing.Point(470, 80)
-        Me.ButtonThirdChoice.Size = New System.Drawing.Size(100, 36)
-        Me.BusyPanel.Controls.Add(Me.ButtonThirdChoice)
+        Me.btnPrintStatusOK.Name = "btnPrintStatusOK"
+        Me.btnPrintStatusOK.Location = New System.Drawing.Point(470, 80)
+        Me.btnPrintStatusOK.Size = New System.Drawing.Size(100, 36)
+        Me.BusyPanel.Controls.Add(Me.btnPrintStatusOK)
         '
-        'StatusCaptionLabel
+        'Label4
         '
-        Me.StatusCaptionLabel.Name = "StatusCaptionLabel"
-        Me.StatusCaptionLabel.Location = New System.Drawing.Point(20, 22)
-        Me.StatusCaptionLabel.Size = New System.Drawing.Size(130, 20)
-        Me.StatusCaptionLabel.Text = "Expected Item"
-        Me.SecondTabPage.Controls.Add(Me.StatusCaptionLabel)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Location = New System.Drawing.Point(20, 22)
+        Me.Label4.Size = New System.Drawing.Size(130, 20)
+        Me.Label4.Text = "Expected Item"
+        Me.SecondTabPage.Controls.Add(Me.Label4)
         '
         'ExpectedItemNumberTextBox
         '
@@ -343,20 +367,20 @@ Partial Class frmMain
         Me.KeyboardButtonSecondary.Text = "Keyboard"
         Me.SecondTabPage.Controls.Add(Me.KeyboardButtonSecondary)
         '
-        'PaperSizeLabel
+        'Label3
         '
-        Me.PaperSizeLabel.Name = "PaperSizeLabel"
-        Me.PaperSizeLabel.Location = New System.Drawing.Point(20, 62)
-        Me.PaperSizeLabel.Size = New System.Drawing.Size(130, 20)
-        Me.PaperSizeLabel.Text = "Quantity"
-        Me.SecondTabPage.Controls.Add(Me.PaperSizeLabel)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Location = New System.Drawing.Point(20, 62)
+        Me.Label3.Size = New System.Drawing.Size(130, 20)
+        Me.Label3.Text = "Quantity"
+        Me.SecondTabPage.Controls.Add(Me.Label3)
         '
-        'ItemNumberTextBox
+        'txtPortalQuantity
         '
-        Me.ItemNumberTextBox.Name = "ItemNumberTextBox"
-        Me.ItemNumberTextBox.Location = New System.Drawing.Point(160, 60)
-        Me.ItemNumberTextBox.Size = New System.Drawing.Size(80, 20)
-        Me.SecondTabPage.Controls.Add(Me.ItemNumberTextBox)
+        Me.txtPortalQuantity.Name = "txtPortalQuantity"
+        Me.txtPortalQuantity.Location = New System.Drawing.Point(160, 60)
+        Me.txtPortalQuantity.Size = New System.Drawing.Size(80, 20)
+        Me.SecondTabPage.Controls.Add(Me.txtPortalQuantity)
         '
         'PortalQuantityButton
         '
@@ -366,13 +390,13 @@ Partial Class frmMain
         Me.PortalQuantityButton.Text = "..."
         Me.SecondTabPage.Controls.Add(Me.PortalQuantityButton)
         '
-        'PrinterNameLabel
+        'Label5
         '
-        Me.PrinterNameLabel.Name = "PrinterNameLabel"
-        Me.PrinterNameLabel.Location = New System.Drawing.Point(20, 102)
-        Me.PrinterNameLabel.Size = New System.Drawing.Size(130, 20)
-        Me.PrinterNameLabel.Text = "Pallet Id"
-        Me.SecondTabPage.Controls.Add(Me.PrinterNameLabel)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Location = New System.Drawing.Point(20, 102)
+        Me.Label5.Size = New System.Drawing.Size(130, 20)
+        Me.Label5.Text = "Pallet Id"
+        Me.SecondTabPage.Controls.Add(Me.Label5)
         '
         'PalletReportIdTextBox
         '
@@ -435,13 +459,13 @@ Partial Class frmMain
         Me.InstructionLabel.Text = "Enter the expected item, quantity and pallet id, then start the scan."
         Me.DetailFirstTabPage.Controls.Add(Me.InstructionLabel)
         '
-        'ButtonClear
+        'btnPortalStartScan
         '
-        Me.ButtonClear.Name = "ButtonClear"
-        Me.ButtonClear.Location = New System.Drawing.Point(10, 60)
-        Me.ButtonClear.Size = New System.Drawing.Size(150, 40)
-        Me.ButtonClear.Text = "Start Scan"
-        Me.DetailFirstTabPage.Controls.Add(Me.ButtonClear)
+        Me.btnPortalStartScan.Name = "btnPortalStartScan"
+        Me.btnPortalStartScan.Location = New System.Drawing.Point(10, 60)
+        Me.btnPortalStartScan.Size = New System.Drawing.Size(150, 40)
+        Me.btnPortalStartScan.Text = "Start Scan"
+        Me.DetailFirstTabPage.Controls.Add(Me.btnPortalStartScan)
         '
         'CaptionLabel
         '
@@ -451,12 +475,12 @@ Partial Class frmMain
         Me.CaptionLabel.Text = "Scanning, time left:"
         Me.ScanTabPage.Controls.Add(Me.CaptionLabel)
         '
-        'ElapsedLabel
+        'lblScanTimeRemainingValue
         '
-        Me.ElapsedLabel.Name = "ElapsedLabel"
-        Me.ElapsedLabel.Location = New System.Drawing.Point(220, 10)
-        Me.ElapsedLabel.Size = New System.Drawing.Size(150, 20)
-        Me.ScanTabPage.Controls.Add(Me.ElapsedLabel)
+        Me.lblScanTimeRemainingValue.Name = "lblScanTimeRemainingValue"
+        Me.lblScanTimeRemainingValue.Location = New System.Drawing.Point(220, 10)
+        Me.lblScanTimeRemainingValue.Size = New System.Drawing.Size(150, 20)
+        Me.ScanTabPage.Controls.Add(Me.lblScanTimeRemainingValue)
         '
         'StopScanButton
         '
@@ -514,12 +538,12 @@ Partial Class frmMain
         Me.LoadingPanel.Visible = False
         Me.DetailSecondTabPage.Controls.Add(Me.LoadingPanel)
         '
-        'JobPanel
+        'pnlObsInfo
         '
-        Me.JobPanel.Name = "JobPanel"
-        Me.JobPanel.Location = New System.Drawing.Point(460, 16)
-        Me.JobPanel.Size = New System.Drawing.Size(500, 430)
-        Me.SecondTabPage.Controls.Add(Me.JobPanel)
+        Me.pnlObsInfo.Name = "pnlObsInfo"
+        Me.pnlObsInfo.Location = New System.Drawing.Point(460, 16)
+        Me.pnlObsInfo.Size = New System.Drawing.Size(500, 430)
+        Me.SecondTabPage.Controls.Add(Me.pnlObsInfo)
         '
         'GridPallets
         '
@@ -527,72 +551,72 @@ Partial Class frmMain
         Me.GridPallets.Location = New System.Drawing.Point(0, 0)
         Me.GridPallets.Size = New System.Drawing.Size(500, 200)
         Me.GridPallets.AllowUserToAddRows = False
-        Me.GridPallets.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.JobIdColumn, Me.JobNameColumn, Me.JobStatusColumn})
-        Me.JobPanel.Controls.Add(Me.GridPallets)
+        Me.GridPallets.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colItemNumberDGV, Me.colDescriptionDGV, Me.colQuantityDGV})
+        Me.pnlObsInfo.Controls.Add(Me.GridPallets)
         '
-        'JobIdColumn
+        'colItemNumberDGV
         '
-        Me.JobIdColumn.Name = "JobIdColumn"
-        Me.JobIdColumn.HeaderText = "Item Number"
+        Me.colItemNumberDGV.Name = "colItemNumberDGV"
+        Me.colItemNumberDGV.HeaderText = "Item Number"
         '
-        'JobNameColumn
+        'colDescriptionDGV
         '
-        Me.JobNameColumn.Name = "JobNameColumn"
-        Me.JobNameColumn.HeaderText = "Description"
+        Me.colDescriptionDGV.Name = "colDescriptionDGV"
+        Me.colDescriptionDGV.HeaderText = "Description"
         '
-        'JobStatusColumn
+        'colQuantityDGV
         '
-        Me.JobStatusColumn.Name = "JobStatusColumn"
-        Me.JobStatusColumn.HeaderText = "Quantity"
+        Me.colQuantityDGV.Name = "colQuantityDGV"
+        Me.colQuantityDGV.HeaderText = "Quantity"
         '
-        'QueueGrid
+        'dgvBadTags
         '
-        Me.QueueGrid.Name = "QueueGrid"
-        Me.QueueGrid.Location = New System.Drawing.Point(0, 210)
-        Me.QueueGrid.Size = New System.Drawing.Size(500, 150)
-        Me.QueueGrid.AllowUserToAddRows = False
-        Me.QueueGrid.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.QueueIdColumn, Me.QueueStateColumn})
-        Me.JobPanel.Controls.Add(Me.QueueGrid)
+        Me.dgvBadTags.Name = "dgvBadTags"
+        Me.dgvBadTags.Location = New System.Drawing.Point(0, 210)
+        Me.dgvBadTags.Size = New System.Drawing.Size(500, 150)
+        Me.dgvBadTags.AllowUserToAddRows = False
+        Me.dgvBadTags.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.colTagId, Me.colFailReason})
+        Me.pnlObsInfo.Controls.Add(Me.dgvBadTags)
         '
-        'QueueIdColumn
+        'colTagId
         '
-        Me.QueueIdColumn.Name = "QueueIdColumn"
-        Me.QueueIdColumn.HeaderText = "Tag"
+        Me.colTagId.Name = "colTagId"
+        Me.colTagId.HeaderText = "Tag"
         '
-        'QueueStateColumn
+        'colFailReason
         '
-        Me.QueueStateColumn.Name = "QueueStateColumn"
-        Me.QueueStateColumn.HeaderText = "Reason"
+        Me.colFailReason.Name = "colFailReason"
+        Me.colFailReason.HeaderText = "Reason"
         '
-        'QueueUpdatedLabel
+        'Label8
         '
-        Me.QueueUpdatedLabel.Name = "QueueUpdatedLabel"
-        Me.QueueUpdatedLabel.Location = New System.Drawing.Point(0, 372)
-        Me.QueueUpdatedLabel.Size = New System.Drawing.Size(70, 20)
-        Me.QueueUpdatedLabel.Text = "Expected:"
-        Me.JobPanel.Controls.Add(Me.QueueUpdatedLabel)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Location = New System.Drawing.Point(0, 372)
+        Me.Label8.Size = New System.Drawing.Size(70, 20)
+        Me.Label8.Text = "Expected:"
+        Me.pnlObsInfo.Controls.Add(Me.Label8)
         '
-        'LabelTotalQty
+        'lblExpectedQty
         '
-        Me.LabelTotalQty.Name = "LabelTotalQty"
-        Me.LabelTotalQty.Location = New System.Drawing.Point(70, 372)
-        Me.LabelTotalQty.Size = New System.Drawing.Size(60, 20)
-        Me.JobPanel.Controls.Add(Me.LabelTotalQty)
+        Me.lblExpectedQty.Name = "lblExpectedQty"
+        Me.lblExpectedQty.Location = New System.Drawing.Point(70, 372)
+        Me.lblExpectedQty.Size = New System.Drawing.Size(60, 20)
+        Me.pnlObsInfo.Controls.Add(Me.lblExpectedQty)
         '
-        'QueueTotalLabel
+        'Label7
         '
-        Me.QueueTotalLabel.Name = "QueueTotalLabel"
-        Me.QueueTotalLabel.Location = New System.Drawing.Point(140, 372)
-        Me.QueueTotalLabel.Size = New System.Drawing.Size(50, 20)
-        Me.QueueTotalLabel.Text = "Good:"
-        Me.JobPanel.Controls.Add(Me.QueueTotalLabel)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Location = New System.Drawing.Point(140, 372)
+        Me.Label7.Size = New System.Drawing.Size(50, 20)
+        Me.Label7.Text = "Good:"
+        Me.pnlObsInfo.Controls.Add(Me.Label7)
         '
-        'ConnectionLabel
+        'lblCurGoodTags
         '
-        Me.ConnectionLabel.Name = "ConnectionLabel"
-        Me.ConnectionLabel.Location = New System.Drawing.Point(190, 372)
-        Me.ConnectionLabel.Size = New System.Drawing.Size(60, 20)
-        Me.JobPanel.Controls.Add(Me.ConnectionLabel)
+        Me.lblCurGoodTags.Name = "lblCurGoodTags"
+        Me.lblCurGoodTags.Location = New System.Drawing.Point(190, 372)
+        Me.lblCurGoodTags.Size = New System.Drawing.Size(60, 20)
+        Me.pnlObsInfo.Controls.Add(Me.lblCurGoodTags)
         '
         'FooterLabelOne
         '
@@ -600,14 +624,14 @@ Partial Class frmMain
         Me.FooterLabelOne.Location = New System.Drawing.Point(260, 372)
         Me.FooterLabelOne.Size = New System.Drawing.Size(50, 20)
         Me.FooterLabelOne.Text = "Bad:"
-        Me.JobPanel.Controls.Add(Me.FooterLabelOne)
+        Me.pnlObsInfo.Controls.Add(Me.FooterLabelOne)
         '
-        'LabelTotalCount
+        'lblCurBadTags
         '
-        Me.LabelTotalCount.Name = "LabelTotalCount"
-        Me.LabelTotalCount.Location = New System.Drawing.Point(310, 372)
-        Me.LabelTotalCount.Size = New System.Drawing.Size(60, 20)
-        Me.JobPanel.Controls.Add(Me.LabelTotalCount)
+        Me.lblCurBadTags.Name = "lblCurBadTags"
+        Me.lblCurBadTags.Location = New System.Drawing.Point(310, 372)
+        Me.lblCurBadTags.Size = New System.Drawing.Size(60, 20)
+        Me.pnlObsInfo.Controls.Add(Me.lblCurBadTags)
         '
         'LayoutPanel
         '
@@ -623,38 +647,38 @@ Partial Class frmMain
         Me.MenuButton.Text = "Menu"
         Me.LayoutPanel.Controls.Add(Me.MenuButton)
         '
-        'JobIdLabel
+        'lblReaderStatus
         '
-        Me.JobIdLabel.Name = "JobIdLabel"
-        Me.JobIdLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Controls.Add(Me.JobIdLabel)
+        Me.lblReaderStatus.Name = "lblReaderStatus"
+        Me.lblReaderStatus.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LayoutPanel.Controls.Add(Me.lblReaderStatus)
         '
-        'JobStatusLabel
+        'lblPrinterStatus
         '
-        Me.JobStatusLabel.Name = "JobStatusLabel"
-        Me.JobStatusLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Controls.Add(Me.JobStatusLabel)
+        Me.lblPrinterStatus.Name = "lblPrinterStatus"
+        Me.lblPrinterStatus.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LayoutPanel.Controls.Add(Me.lblPrinterStatus)
         '
-        'JobDateLabel
+        'lblHostStatus
         '
-        Me.JobDateLabel.Name = "JobDateLabel"
-        Me.JobDateLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Controls.Add(Me.JobDateLabel)
+        Me.lblHostStatus.Name = "lblHostStatus"
+        Me.lblHostStatus.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LayoutPanel.Controls.Add(Me.lblHostStatus)
         '
-        'FooterLabelTwo
+        'lblCurrentShift
         '
-        Me.FooterLabelTwo.Name = "FooterLabelTwo"
-        Me.FooterLabelTwo.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Controls.Add(Me.FooterLabelTwo)
+        Me.lblCurrentShift.Name = "lblCurrentShift"
+        Me.lblCurrentShift.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LayoutPanel.Controls.Add(Me.lblCurrentShift)
         '
-        'TimeLabel
+        'lblVersion
         '
-        Me.TimeLabel.Name = "TimeLabel"
-        Me.TimeLabel.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.LayoutPanel.Controls.Add(Me.TimeLabel)
+        Me.lblVersion.Name = "lblVersion"
+        Me.lblVersion.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.LayoutPanel.Controls.Add(Me.lblVersion)
         AddHandler Me.MenuButton.Click, AddressOf Me.ShowContextMenu
-        AddHandler Me.RowContextMenuCopyItem.Click, AddressOf Me.ShowOptionsDialog
-        AddHandler Me.RowContextMenuDeleteItem.Click, AddressOf Me.OpenSettingsClicked
+        AddHandler Me.mnuOptions.Click, AddressOf Me.ShowOptionsDialog
+        AddHandler Me.mnuExit.Click, AddressOf Me.OpenSettingsClicked
         AddHandler Me.RefreshTimer2.Tick, AddressOf Me.UpdateTabColors
         AddHandler Me.MainTabControl.SelectedPageChanged, AddressOf Me.OnTabPageChanged
         AddHandler Me.DetailTabControl.SelectedPageChanged, AddressOf Me.OnTabPageChanged2
@@ -664,17 +688,17 @@ Partial Class frmMain
         AddHandler Me.PalletWorker.DoWork, AddressOf Me.OnPalletWork
         AddHandler Me.PalletWorker.ProgressChanged, AddressOf Me.OnPalletWorkProgress
         AddHandler Me.PalletWorker.RunWorkerCompleted, AddressOf Me.OnPalletWorkCompleted
-        AddHandler Me.DetailSaveButton.Click, AddressOf Me.OnFormLoad2
-        AddHandler Me.ButtonReprint.Click, AddressOf Me.OnModeButtonClick
-        AddHandler Me.ButtonContinue.Click, AddressOf Me.OnKeypadToggled
+        AddHandler Me.btnPrintStart.Click, AddressOf Me.OnFormLoad2
+        AddHandler Me.btnPrintPause.Click, AddressOf Me.OnModeButtonClick
+        AddHandler Me.btnPrintCancel.Click, AddressOf Me.OnKeypadToggled
         AddHandler Me.PrinterQtyButton.Click, AddressOf Me.OnQuantityKeypadClosed
-        AddHandler Me.ButtonFirstChoice.Click, AddressOf Me.OnActionButtonClick
-        AddHandler Me.ButtonSecondChoice.Click, AddressOf Me.OnActionButtonClick
-        AddHandler Me.ButtonThirdChoice.Click, AddressOf Me.OnActionButtonClick
-        AddHandler Me.ButtonClear.Click, AddressOf Me.OnButtonClearClick
+        AddHandler Me.btnPrintStatusResume.Click, AddressOf Me.OnActionButtonClick
+        AddHandler Me.btnPrintStatusCancel.Click, AddressOf Me.OnActionButtonClick
+        AddHandler Me.btnPrintStatusOK.Click, AddressOf Me.OnActionButtonClick
+        AddHandler Me.btnPortalStartScan.Click, AddressOf Me.OnButtonClearClick
         AddHandler Me.StopScanButton.Click, AddressOf Me.OnStopClicked
-        AddHandler Me.RefreshTimer.Tick, AddressOf Me.OnStopClicked
-        AddHandler Me.ElapsedTimer.Tick, AddressOf Me.UpdateElapsedTime
+        AddHandler Me.RfidScanTimeoutTimer.Tick, AddressOf Me.OnStopClicked
+        AddHandler Me.ScanCountDownTimer.Tick, AddressOf Me.UpdateElapsedTime
         AddHandler Me.PortalQuantityButton.Click, AddressOf Me.OnGroupKeypadClosed
         AddHandler Me.PalletIdKeyboardButton.Click, AddressOf Me.OnPalletKeypadClosed
         AddHandler Me.PortalCancelButton.Click, AddressOf Me.OnResetTabClick

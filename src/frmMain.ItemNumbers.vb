@@ -70,9 +70,9 @@ Partial Public Class frmMain
     ''' the reader connected and the portal fields valid.
     ''' </summary>
     Private Shared Sub EnableControlBasedOnRunState(ByVal form As frmMain, ByVal readerConnected As Boolean)
-        Dim scanning As Boolean = form.RefreshTimer.Enabled
+        Dim scanning As Boolean = form.RfidScanTimeoutTimer.Enabled
         form.StopScanButton.Enabled = scanning
-        form.ButtonClear.Enabled = readerConnected AndAlso Not scanning AndAlso form._formValidator2.IsValid
+        form.btnPortalStartScan.Enabled = readerConnected AndAlso Not scanning AndAlso form._formValidator2.IsValid
     End Sub
 
 End Class

@@ -267,11 +267,11 @@ Partial Public Class frmMain
         End If
 
 
-        JobDateLabel.Text = strDisplayString
+        lblHostStatus.Text = strDisplayString
 
-        JobDateLabel.ForeColor = If(bConnected, ConnectionStatusBackColor, ConnectionStatusBackColorWarning)
+        lblHostStatus.ForeColor = If(bConnected, ConnectionStatusBackColor, ConnectionStatusBackColorWarning)
 
-        JobDateLabel.Font = If(bConnected, ConnectionStatusFont, ConnectionStatusFontWarning)
+        lblHostStatus.Font = If(bConnected, ConnectionStatusFont, ConnectionStatusFontWarning)
 
     End Sub
 

@@ -8,7 +8,7 @@ Partial Public Class frmMain
         Holders.InternalHolder041.Invoke()
         Holders.InstanceHolder1082.Apply(Me.DetailTabControl, CType(Holders.ResourceBlob.ReadInt(3552), DevExpress.Utils.DefaultBoolean))
         Holders.InstanceHolder25.Apply(Me)
-        Holders.SharedHolder060.Apply(Me.TimeLabel, Holders.InternalHolder014.Invoke(Holders.ResourceStrings.ReadString(4193), Holders.TextHolder.Apply(Holders.InfoHolder.Apply(Holders.SharedSlot006.Apply(Holders.ApplicationLifetime.Instance)))))
+        Holders.SharedHolder060.Apply(Me.lblVersion, Holders.InternalHolder014.Invoke(Holders.ResourceStrings.ReadString(4193), Holders.TextHolder.Apply(Holders.InfoHolder.Apply(Holders.SharedSlot006.Apply(Holders.ApplicationLifetime.Instance)))))
 
         Dim element As DevExpress.Skins.SkinElement
         Dim skin As DevExpress.Skins.Skin = Holders.SelfHolder003.Invoke(Holders.SharedSlot021.Apply(Holders.SelfHolder056.Invoke()))
@@ -21,7 +21,7 @@ Partial Public Class frmMain
         Holders.InstanceHolder107.Invoke(Holders.LogLevelHolder.Invoke(CType(Holders.ResourceBlob.ReadInt(3564), RenleTro.Logger.LogLevel)))
         Me._palletGroup = Holders.InternalHolder009.Invoke(Holders.ResourceBlob.ReadInt(3568), TimeSpan.MinValue)
 
-        Holders.SharedHolder060.Apply(Me.ConnectionLabel, Holders.ResourceStrings.ReadString(4196))
+        Holders.SharedHolder060.Apply(Me.lblCurGoodTags, Holders.ResourceStrings.ReadString(4196))
         Holders.SharedHolder030.Apply(Me.BusyPanel, Holders.ResourceBlob.ReadInt(3572) <> 0)
         Holders.SharedHolder060.Apply(Me.FooterLabelThree, "")
 
@@ -116,7 +116,7 @@ Partial Public Class frmMain
 
         Holders.SharedHolder086.Apply(Me._formValidator2, Me.ExpectedItemNumberTextBox, Nothing, New RenleTro.Windows.Forms.FormValidator.CustomValidator(AddressOf Me.ValidatePortalItemNum), Holders.ResourceBlob.ReadInt(3628) <> 0)
 
-        Holders.SingletonHolder046.Apply(Me._formValidator2, Me.ItemNumberTextBox, _
+        Holders.SingletonHolder046.Apply(Me._formValidator2, Me.txtPortalQuantity, _
             Holders.ResourceBlob.ReadInt(3632), _
             Holders.ResourceBlob.ReadInt(3636), _
             Holders.ResourceBlob.ReadInt(3640), _
@@ -135,7 +135,7 @@ Partial Public Class frmMain
             Holders.SharedHolder078.Apply(Me.PalletReportIdTextBox, "")
         End If
 
-        Holders.InstanceHolder63.Apply(Me.RefreshTimer, Holders.ResourceBlob.ReadInt(3660))
+        Holders.InstanceHolder63.Apply(Me.RfidScanTimeoutTimer, Holders.ResourceBlob.ReadInt(3660))
 
         ' The initialization worker is handled last, after every device object, handler and
         ' validator has been set up.

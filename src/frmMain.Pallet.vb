@@ -64,7 +64,7 @@ Partial Public Class frmMain
             ' Any other dialog result leaves the text box unchanged.
             If CInt(DialogResultReader.Invoke(keypad)) = ResourceBlob.ReadInt(4872) Then
                 Dim value As Integer = SingletonHolder026.Invoke(keypad)
-                SharedHolder078.Invoke(ItemNumberTextBox, IntegerRefWrapper.Execute(value))
+                SharedHolder078.Invoke(txtPortalQuantity, IntegerRefWrapper.Execute(value))
             End If
         End Using
     End Sub
@@ -87,7 +87,7 @@ Partial Public Class frmMain
     Private Sub OnButtonClearClick(sender As Object, e As System.EventArgs)
         ' Clearing reruns the form's load handler with this button as sender and no event args, so
         ' that handler must accept a Nothing e.
-        OnFormLoad(ButtonClear, Nothing)
+        OnFormLoad(btnPortalStartScan, Nothing)
     End Sub
 
     Private Sub OnShowTabClick(sender As Object, e As System.EventArgs)
@@ -111,7 +111,7 @@ Partial Public Class frmMain
         ' entry.
         If SingletonHolder066.Invoke(DetailTabControl) = ResourceBlob.ReadInt(4904) Then
             SharedHolder078.Invoke(ExpectedItemNumberTextBox, "")
-            SharedHolder078.Invoke(ItemNumberTextBox, "")
+            SharedHolder078.Invoke(txtPortalQuantity, "")
             SharedHolder078.Invoke(PalletReportIdTextBox, "")
         End If
     End Sub
@@ -174,11 +174,11 @@ Partial Public Class frmMain
 
     Protected Sub UIUpdateCounts()
         ' All three counts use the same format string.
-        SharedHolder060.Invoke(LabelTotalQty, StaticHolder075.Execute(_palletGroup.TotalPalletQty, ResourceStrings.ReadString(6714)))
+        SharedHolder060.Invoke(lblExpectedQty, StaticHolder075.Execute(_palletGroup.TotalPalletQty, ResourceStrings.ReadString(6714)))
         Dim count As Integer = SharedSlot101.Invoke(_palletGroup)
-        SharedHolder060.Invoke(ConnectionLabel, StaticHolder075.Execute(count, ResourceStrings.ReadString(6714)))
+        SharedHolder060.Invoke(lblCurGoodTags, StaticHolder075.Execute(count, ResourceStrings.ReadString(6714)))
         count = InstanceHolder117.Invoke(_palletGroup)
-        SharedHolder060.Invoke(LabelTotalCount, StaticHolder075.Execute(count, ResourceStrings.ReadString(6714)))
+        SharedHolder060.Invoke(lblCurBadTags, StaticHolder075.Execute(count, ResourceStrings.ReadString(6714)))
     End Sub
 
     Private Sub UpdateShiftLabel()
@@ -190,9 +190,9 @@ Partial Public Class frmMain
         End If
         ' Text, colour and font all follow the same flag, so they stay in step.
         Dim statusText As String = InstanceHolder1332.Execute(ResourceStrings.ReadString(6725), If(connected, ResourceStrings.ReadString(5051), ResourceStrings.ReadString(5034)))
-        SharedHolder060.Invoke(JobIdLabel, statusText)
-        StaticHolder116.Invoke(JobIdLabel, If(connected, SuccessColor.Execute(), SelfHolder062.Execute()))
-        LabelFontSetter.Invoke(JobIdLabel, If(connected, InternalHolder038.Execute(), ConnectionStatusFontWarning))
+        SharedHolder060.Invoke(lblReaderStatus, statusText)
+        StaticHolder116.Invoke(lblReaderStatus, If(connected, SuccessColor.Execute(), SelfHolder062.Execute()))
+        LabelFontSetter.Invoke(lblReaderStatus, If(connected, InternalHolder038.Execute(), ConnectionStatusFontWarning))
     End Sub
 
     Private Sub ApplyShiftChange(manager As ShiftManager)
@@ -215,7 +215,7 @@ Partial Public Class frmMain
     Private Sub UpdateShiftDisplay()
         Dim format As String = ResourceStrings.ReadString(6748)
         Dim shiftNumber As Integer = StaticHolder090.Invoke(_shiftManager)
-        SharedHolder060.Invoke(FooterLabelTwo, InstanceHolder98.Execute(format, IntegerRefWrapper.Execute(shiftNumber), SingletonHolder090.Invoke(_shiftManager)))
+        SharedHolder060.Invoke(lblCurrentShift, InstanceHolder98.Execute(format, IntegerRefWrapper.Execute(shiftNumber), SingletonHolder090.Invoke(_shiftManager)))
     End Sub
 
     Protected Friend Sub UpgradeMySettings()

@@ -132,14 +132,14 @@ Partial Public Class frmMain
 	End Sub
 
 	Private Sub SetControlEnabled(ByVal ControlToEnable As Control, ByVal EnableItem As Boolean)
-		ButtonClear.Enabled = (EnableItem AndAlso _formValidator2.IsValid)
+		btnPortalStartScan.Enabled = (EnableItem AndAlso _formValidator2.IsValid)
 	End Sub
 
 	Private Sub ClearGrids()
 		GridPallets.Rows.Clear()
 		' Counts are cleared with the pallet grid so the two stay in step.
 		_itemCounts.Clear()
-		QueueGrid.Rows.Clear()
+		dgvBadTags.Rows.Clear()
 	End Sub
 
 	Private ReadOnly Property IsLlrpReady As Boolean
@@ -152,7 +152,7 @@ Partial Public Class frmMain
 	Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs)
 		ClearGrids()
 
-		_palletGroup = New PalletGroup(CInt(Val(ItemNumberTextBox.Text)), My.Settings.PalletScanTimer)
+		_palletGroup = New PalletGroup(CInt(Val(txtPortalQuantity.Text)), My.Settings.PalletScanTimer)
 
 
 		_palletGroup.ExpectedItemNumber = ExpectedItemNumberTextBox.Text
@@ -169,14 +169,14 @@ Partial Public Class frmMain
 		' The interval is the pallet's scan duration in milliseconds, so a 5-second ScanDuration
 		' gives 5000. WinForms rejects an interval below 1, so ScanDuration must be at least one
 		' millisecond.
-		RefreshTimer.Interval = CInt(_palletGroup.ScanDuration.TotalMilliseconds)
-		RefreshTimer.Start()
-		ElapsedTimer.Start()
+		RfidScanTimeoutTimer.Interval = CInt(_palletGroup.ScanDuration.TotalMilliseconds)
+		RfidScanTimeoutTimer.Start()
+		ScanCountDownTimer.Start()
 		' StartTime is set before the label first reads ElapsedTime.
 		_palletGroup.StartTime = DateTime.Now
 
 
-		ElapsedLabel.Text = _palletGroup.ElapsedTime.ToString("T")
+		lblScanTimeRemainingValue.Text = _palletGroup.ElapsedTime.ToString("T")
 
 		RedoTheLoading(Me)
 		SearchTaggedItems(Me)
@@ -232,8 +232,8 @@ Partial Public Class frmMain
 					tagValue = tagEpc.CabineTrack96Value
 				End If
 
-				QueueGrid.Rows.Add(New String() {tagValue, tagLocation})
-				QueueGrid.Refresh()
+				dgvBadTags.Rows.Add(New String() {tagValue, tagLocation})
+				dgvBadTags.Refresh()
 			End If
 
 			' This runs for matched and unmatched tags alike, and a failure here is logged by the
@@ -247,7 +247,7 @@ Partial Public Class frmMain
 	End Sub
 
 	Private Sub UpdateElapsedTime(ByVal sender As Object, ByVal e As EventArgs)
-		ElapsedLabel.Text = _palletGroup.ElapsedTime.ToString("T")
+		lblScanTimeRemainingValue.Text = _palletGroup.ElapsedTime.ToString("T")
 	End Sub
 
 	Private Sub OnStopClicked(ByVal sender As Object, ByVal e As EventArgs)
@@ -259,9 +259,9 @@ Partial Public Class frmMain
 		' Inventory stops first, but tag reads already posted with BeginInvoke still run on the UI
 		' thread after this returns.
 		_llrpControl.StopInventory()
-		ElapsedTimer.Enabled = ResourceBlob.ReadInt(4832) <> 0
-		RefreshTimer.Enabled = ResourceBlob.ReadInt(4836) <> 0
-		ElapsedLabel.Text = ResourceStrings.ReadString(6438)
+		ScanCountDownTimer.Enabled = ResourceBlob.ReadInt(4832) <> 0
+		RfidScanTimeoutTimer.Enabled = ResourceBlob.ReadInt(4836) <> 0
+		lblScanTimeRemainingValue.Text = ResourceStrings.ReadString(6438)
 		' IsLlrpReady is used because it treats a missing reader as not connected instead of
 		' throwing.
 		EnableControlBasedOnRunState(Me, IsLlrpReady)

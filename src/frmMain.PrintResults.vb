@@ -14,7 +14,7 @@ Partial Public Class frmMain
     ''' recently.
     ''' </summary>
     Protected Sub LoadPanel()
-        FooterVersionLabel.ImageIndex = MapMessageBoxIcon(_messageIcon)
+        lblIcon.ImageIndex = MapMessageBoxIcon(_messageIcon)
         FooterLabelThree.Text = _pendingMessage
         FooterLabelThree.TextAlign = GetMessageBoxAlignment(_messageOptions)
         ConfigureButtons(_messageButtons, _messageDefaultButton)
@@ -57,7 +57,7 @@ Partial Public Class frmMain
 
     ' Control the buttons at the print menus
     Private Sub ConfigureButtons(btns As MessageBoxButtons, dflt As MessageBoxDefaultButton)
-        Dim buttons() As SimpleButton = New SimpleButton() {ButtonFirstChoice, ButtonSecondChoice, ButtonThirdChoice}
+        Dim buttons() As SimpleButton = New SimpleButton() {btnPrintStatusResume, btnPrintStatusCancel, btnPrintStatusOK}
 
         For Each b As SimpleButton In buttons
             b.Visible = False
@@ -116,8 +116,8 @@ Partial Public Class frmMain
                     _printingLevel = CType(ResourceBlob.ReadInt(4352), PrintingLevel)
                     FooterLabelThree.ForeColor = Color.Green
                     ShowMessage(ResourceStrings.ReadString(5710), CType(ResourceBlob.ReadInt(4356), MessageBoxButtons), CType(ResourceBlob.ReadInt(4360), MessageBoxIcon), CType(ResourceBlob.ReadInt(4364), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(4368), MessageBoxOptions))
-                    ButtonReprint.Enabled = ResourceBlob.ReadInt(4372) <> 0
-                    ButtonContinue.Enabled = ResourceBlob.ReadInt(4376) <> 0
+                    btnPrintPause.Enabled = ResourceBlob.ReadInt(4372) <> 0
+                    btnPrintCancel.Enabled = ResourceBlob.ReadInt(4376) <> 0
                 Else
                     ' The first argument is the number of the next label, not the count so far,
                     ' e.g. 3 of 10 printed passes 4 and 10.
@@ -137,8 +137,8 @@ Partial Public Class frmMain
             _printingLevel = CType(ResourceBlob.ReadInt(4408), PrintingLevel)
             FooterLabelThree.ForeColor = Color.Red
             ShowMessage(ResourceStrings.ReadString(5932), CType(ResourceBlob.ReadInt(4412), MessageBoxButtons), CType(ResourceBlob.ReadInt(4416), MessageBoxIcon), CType(ResourceBlob.ReadInt(4420), MessageBoxDefaultButton), CType(ResourceBlob.ReadInt(4424), MessageBoxOptions))
-            ButtonReprint.Enabled = ResourceBlob.ReadInt(4428) <> 0
-            ButtonContinue.Enabled = ResourceBlob.ReadInt(4432) <> 0
+            btnPrintPause.Enabled = ResourceBlob.ReadInt(4428) <> 0
+            btnPrintCancel.Enabled = ResourceBlob.ReadInt(4432) <> 0
         End If
     End Sub
 

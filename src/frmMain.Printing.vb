@@ -50,7 +50,7 @@ Partial Public Class frmMain
 
     ' The save button is enabled only when the printer is connected and the validator allows
     ' print buttons.
-    DetailSaveButton.Enabled = (If(IsPrinterConnected AndAlso _formValidator.PrintButtonsDisplay, Holders.ResourceBlob.ReadInt(4156), Holders.ResourceBlob.ReadInt(4152)) <> 0)
+    btnPrintStart.Enabled = (If(IsPrinterConnected AndAlso _formValidator.PrintButtonsDisplay, Holders.ResourceBlob.ReadInt(4156), Holders.ResourceBlob.ReadInt(4152)) <> 0)
 
   End Sub
 
@@ -110,9 +110,9 @@ Partial Public Class frmMain
     ' The tag manager must know the item number before PrintLabel runs.
     _tagManager.ItemNumber = _currentPrintRun.ItemNumber
 
-    DetailSaveButton.Enabled = (Holders.ResourceBlob.ReadInt(4192) <> 0)
-    ButtonReprint.Text = Holders.ResourceStrings.ReadString(1255)
-    KeypadPanel.Enabled = (Holders.ResourceBlob.ReadInt(4196) <> 0)
+    btnPrintStart.Enabled = (Holders.ResourceBlob.ReadInt(4192) <> 0)
+    btnPrintPause.Text = Holders.ResourceStrings.ReadString(1255)
+    pnlPrintStatus.Enabled = (Holders.ResourceBlob.ReadInt(4196) <> 0)
 
     PrintProgressBar.Position = Holders.ResourceBlob.ReadInt(4200)
     ' The bar's maximum follows the requested quantity, so progress fills it for exactly this
@@ -136,10 +136,10 @@ Partial Public Class frmMain
         _printingLevel = CType(Holders.ResourceBlob.ReadInt(4212), PrintingLevel)
         ' Only the change through case 1 starts a print. Case 0 only switches the level.
         PrintLabel()
-        ButtonReprint.Text = Holders.ResourceStrings.ReadString(1255)
+        btnPrintPause.Text = Holders.ResourceStrings.ReadString(1255)
       Case 0
         _printingLevel = CType(Holders.ResourceBlob.ReadInt(4216), PrintingLevel)
-        ButtonReprint.Text = Holders.ResourceStrings.ReadString(1557)
+        btnPrintPause.Text = Holders.ResourceStrings.ReadString(1557)
     End Select
 
   End Sub
@@ -176,7 +176,7 @@ Partial Public Class frmMain
   Private Sub SetKeypadMode(ByVal clearFields As Boolean)
 
     _printingLevel = CType(Holders.ResourceBlob.ReadInt(4228), PrintingLevel)
-    KeypadPanel.Enabled = (Holders.ResourceBlob.ReadInt(4232) <> 0)
+    pnlPrintStatus.Enabled = (Holders.ResourceBlob.ReadInt(4232) <> 0)
 
     ' Clearing leaves the save button unchanged. Keeping the fields re-checks it against the
     ' validator.
@@ -184,7 +184,7 @@ Partial Public Class frmMain
       BarcodeTextBox.Text = Nothing
       CopiesTextBox.Text = Nothing
     Else
-      DetailSaveButton.Enabled = _formValidator.PrintButtonsDisplay
+      btnPrintStart.Enabled = _formValidator.PrintButtonsDisplay
     End If
 
     ' Focus returns to the barcode box so the next scan goes there.
@@ -200,9 +200,9 @@ Partial Public Class frmMain
     End If
 
     Dim status As String = String.Format(Holders.ResourceStrings.ReadString(5543), If(connected, Holders.ResourceStrings.ReadString(5051), Holders.ResourceStrings.ReadString(5034)))
-    JobStatusLabel.Text = status
-    JobStatusLabel.BackColor = If(connected, Color.Green, Color.Red)
-    JobStatusLabel.ForeColor = If(connected, Color.White, Color.Black)
+    lblPrinterStatus.Text = status
+    lblPrinterStatus.BackColor = If(connected, Color.Green, Color.Red)
+    lblPrinterStatus.ForeColor = If(connected, Color.White, Color.Black)
 
   End Sub
 

@@ -23,7 +23,7 @@ Public Class HostTests
     End Function
 
     Private Function HostStatus() As String
-        Dim l As Label = GetField(_form, "_JobDateLabel")
+        Dim l As Label = GetField(_form, "_lblHostStatus")
         Return l.Text & If(l.ForeColor = Drawing.Color.Green, " green", If(l.ForeColor = Drawing.Color.Red, " red", ""))
     End Function
 

@@ -18,23 +18,23 @@ Public Class PortalTests
         Try
             Settings("PalletScanTimer") = TimeSpan.FromMinutes(5)
             CallMember(f, "get_ExpectedItemNumberTextBox").Text = "500"
-            CallMember(f, "get_ItemNumberTextBox").Text = "5"
+            CallMember(f, "get_txtPortalQuantity").Text = "5"
             CallMember(f, "OnButtonClearClick", Nothing, EventArgs.Empty)
             Dim reader As LLRPControl = GetField(f, "_llrpControl")
             Dim tags As EPCEncoding() = {Tag("500", 1), Tag("500", 2), Tag("500", 1), Tag("501", 1), Foreign, Foreign}
             Dim t As New Threading.Thread(Sub() Array.ForEach(tags, Sub(x) CallMember(f, "OnInventoryTagRead", reader, x)))
             t.Start() : t.Join()
-            Dim bad As DataGridView = CallMember(f, "get_QueueGrid")
-            PumpUntil(Function() CallMember(f, "get_LabelTotalCount").Text = "2", 3000)
+            Dim bad As DataGridView = CallMember(f, "get_dgvBadTags")
+            PumpUntil(Function() CallMember(f, "get_lblCurBadTags").Text = "2", 3000)
 
-            Assert.That(CType(CallMember(f, "get_RefreshTimer"), Timer).Enabled, "the scan runs")
+            Assert.That(CType(CallMember(f, "get_RfidScanTimeoutTimer"), Timer).Enabled, "the scan runs")
             ' RecordPallet stops at a hidden read (its row array is sized 0), so the pallet grid gets no
             ' row; the good tags are counted in the pallet group it shows.
             Dim group As PalletGroup = GetField(f, "_palletGroup")
             Assert.That(group.PalletLineItems("500").Qty, [Is].EqualTo(2))
             Assert.That(bad.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value),
                         [Is].EqualTo({Tag("501", 1).CabineTrack96Value & "|Wrong product", Foreign.AsHexString & "|Not Trackpack"}))
-            Assert.That({"get_LabelTotalQty", "get_ConnectionLabel", "get_LabelTotalCount"}.Select(Function(n) CStr(CallMember(f, n).Text)),
+            Assert.That({"get_lblExpectedQty", "get_lblCurGoodTags", "get_lblCurBadTags"}.Select(Function(n) CStr(CallMember(f, n).Text)),
                         [Is].EqualTo({"5", "2", "2"}))
         Finally
             Settings("PalletScanTimer") = scanTime

@@ -15,7 +15,7 @@ Public Class PrinterTests
             Settings("Zebra_Com") = pty
             f = LoadMainWindow()
             Dim pc As PrinterControl = CType(GetField(f, "_printerControl"), PrinterControl)
-            Dim status As Label = CType(CallMember(f, "get_JobStatusLabel"), Label)
+            Dim status As Label = CType(CallMember(f, "get_lblPrinterStatus"), Label)
             Assert.That(status.BackColor, [Is].EqualTo(Drawing.Color.Red))
             Assert.That(PumpUntil(Function() pc.IsConnected), [Is].True)
             ' The worker's event stops at the handler's hidden args size; this is the UI-thread call it marshals to.
