@@ -678,7 +678,7 @@ Partial Class frmMain
         Me.LayoutPanel.Controls.Add(Me.lblVersion)
         AddHandler Me.MenuButton.Click, AddressOf Me.ShowContextMenu
         AddHandler Me.mnuOptions.Click, AddressOf Me.ShowOptionsDialog
-        AddHandler Me.mnuExit.Click, AddressOf Me.OpenSettingsClicked
+        AddHandler Me.mnuExit.Click, AddressOf Me.OnExitClick
         AddHandler Me.RefreshTimer2.Tick, AddressOf Me.UpdateTabColors
         AddHandler Me.MainTabControl.SelectedPageChanged, AddressOf Me.OnTabPageChanged
         AddHandler Me.DetailTabControl.SelectedPageChanged, AddressOf Me.OnTabPageChanged2
@@ -688,23 +688,23 @@ Partial Class frmMain
         AddHandler Me.PalletWorker.DoWork, AddressOf Me.OnPalletWork
         AddHandler Me.PalletWorker.ProgressChanged, AddressOf Me.OnPalletWorkProgress
         AddHandler Me.PalletWorker.RunWorkerCompleted, AddressOf Me.OnPalletWorkCompleted
-        AddHandler Me.btnPrintStart.Click, AddressOf Me.OnFormLoad2
-        AddHandler Me.btnPrintPause.Click, AddressOf Me.OnModeButtonClick
-        AddHandler Me.btnPrintCancel.Click, AddressOf Me.OnKeypadToggled
-        AddHandler Me.PrinterQtyButton.Click, AddressOf Me.OnQuantityKeypadClosed
+        AddHandler Me.btnPrintStart.Click, AddressOf Me.OnPrintStartClick
+        AddHandler Me.btnPrintPause.Click, AddressOf Me.OnPrintPauseClick
+        AddHandler Me.btnPrintCancel.Click, AddressOf Me.OnPrintCancelClick
+        AddHandler Me.PrinterQtyButton.Click, AddressOf Me.OnPrintQuantityClick
         AddHandler Me.btnPrintStatusResume.Click, AddressOf Me.OnActionButtonClick
         AddHandler Me.btnPrintStatusCancel.Click, AddressOf Me.OnActionButtonClick
         AddHandler Me.btnPrintStatusOK.Click, AddressOf Me.OnActionButtonClick
-        AddHandler Me.btnPortalStartScan.Click, AddressOf Me.OnButtonClearClick
+        AddHandler Me.btnPortalStartScan.Click, AddressOf Me.OnStartScanClick
         AddHandler Me.StopScanButton.Click, AddressOf Me.OnStopClicked
         AddHandler Me.RfidScanTimeoutTimer.Tick, AddressOf Me.OnStopClicked
         AddHandler Me.ScanCountDownTimer.Tick, AddressOf Me.UpdateElapsedTime
-        AddHandler Me.PortalQuantityButton.Click, AddressOf Me.OnGroupKeypadClosed
-        AddHandler Me.PalletIdKeyboardButton.Click, AddressOf Me.OnPalletKeypadClosed
+        AddHandler Me.PortalQuantityButton.Click, AddressOf Me.OnPortalQuantityClick
+        AddHandler Me.PalletIdKeyboardButton.Click, AddressOf Me.OnPalletIdClick
         AddHandler Me.PortalCancelButton.Click, AddressOf Me.OnResetTabClick
         AddHandler Me.PortalRescanButton.Click, AddressOf Me.OnShowTabClick
         AddHandler Me.FinishCancelScanButton.Click, AddressOf Me.OnHideTabClick
-        AddHandler Me.FinishSendPalletButton.Click, AddressOf Me.OnLoadStart
+        AddHandler Me.FinishSendPalletButton.Click, AddressOf Me.OnSendPalletClick
         '
         'frmMain
         '

@@ -47,7 +47,7 @@ Partial Public Class frmMain
     ''' Prepares the pallet group for a new scan: it takes the item base records and drops earlier
     ''' results.
     ''' </summary>
-    Private Shared Sub StartTheDamnSearches(ByVal group As PalletGroup, ByVal records As SortedDictionary(Of String, RFIDItemBaseRecord))
+    Private Shared Sub PreparePalletGroup(ByVal group As PalletGroup, ByVal records As SortedDictionary(Of String, RFIDItemBaseRecord))
         group.RFIDItemBaseList = records
         group.Clear()
     End Sub

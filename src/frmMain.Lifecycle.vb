@@ -221,7 +221,7 @@ Partial Public Class frmMain
         Holders.InternalHolder029.Invoke(shutdownValue, managers)
     End Sub
 
-    Private Sub OpenSettingsClicked(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub OnExitClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Holders.SharedHolder055.Apply(Me)
     End Sub
 

@@ -56,7 +56,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub OnGroupKeypadClosed(sender As Object, e As System.EventArgs)
+    Private Sub OnPortalQuantityClick(sender As Object, e As System.EventArgs)
         ' The keypad buttons are reset before the dialog opens. The keypad is disposed by Using
         ' whatever the result.
         ResetKeyboardButtons()
@@ -69,7 +69,7 @@ Partial Public Class frmMain
         End Using
     End Sub
 
-    Private Sub OnPalletKeypadClosed(sender As Object, e As System.EventArgs)
+    Private Sub OnPalletIdClick(sender As Object, e As System.EventArgs)
         ResetKeyboardButtons()
         Using keypad As frmKeypad = KeypadFactory.Execute()
             If CInt(DialogResultReader.Invoke(keypad)) = ResourceBlob.ReadInt(4876) Then
@@ -84,10 +84,9 @@ Partial Public Class frmMain
         InstanceHolder54.Invoke(DetailTabControl, ResourceBlob.ReadInt(4884))
     End Sub
 
-    Private Sub OnButtonClearClick(sender As Object, e As System.EventArgs)
-        ' Clearing reruns the form's load handler with this button as sender and no event args, so
-        ' that handler must accept a Nothing e.
-        OnFormLoad(btnPortalStartScan, Nothing)
+    Private Sub OnStartScanClick(sender As Object, e As System.EventArgs)
+        ' StartScan runs with this button as sender and no event args, so it must accept a Nothing e.
+        StartScan(btnPortalStartScan, Nothing)
     End Sub
 
     Private Sub OnShowTabClick(sender As Object, e As System.EventArgs)
@@ -98,7 +97,7 @@ Partial Public Class frmMain
         InstanceHolder54.Invoke(DetailTabControl, ResourceBlob.ReadInt(4892))
     End Sub
 
-    Private Sub OnLoadStart(sender As Object, e As System.EventArgs)
+    Private Sub OnSendPalletClick(sender As Object, e As System.EventArgs)
         SharedHolder030.Invoke(LoadingPanel, ResourceBlob.ReadInt(4896) <> 0)
         InstanceHolder97.Invoke(Me, ResourceBlob.ReadInt(4900) <> 0)
         ' The worker starts only after the panel and form calls, so that UI state is in place
@@ -128,7 +127,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub OnPalletWorkCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        ' These two calls act on the same targets as the first two calls in OnLoadStart. They run
+        ' These two calls act on the same targets as the first two calls in OnSendPalletClick. They run
         ' before the outcome is examined, so they apply on every branch.
         InstanceHolder97.Invoke(Me, ResourceBlob.ReadInt(4912) <> 0)
         SharedHolder030.Invoke(LoadingPanel, ResourceBlob.ReadInt(4916) <> 0)
@@ -181,7 +180,7 @@ Partial Public Class frmMain
         SharedHolder060.Invoke(lblCurBadTags, StaticHolder075.Execute(count, ResourceStrings.ReadString(6714)))
     End Sub
 
-    Private Sub UpdateShiftLabel()
+    Private Sub UpdateReaderStatus()
         ' And &HFF keeps only the low byte. For example, 256 gives False and 257 gives True. This
         ' default applies only when there is no reader control.
         Dim connected As Boolean = (ResourceBlob.ReadInt(4960) And &HFF) <> 0

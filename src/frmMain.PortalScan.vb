@@ -149,14 +149,14 @@ Partial Public Class frmMain
 		End Get
 	End Property
 
-	Private Sub OnFormLoad(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub StartScan(ByVal sender As Object, ByVal e As EventArgs)
 		ClearGrids()
 
 		_palletGroup = New PalletGroup(CInt(Val(txtPortalQuantity.Text)), My.Settings.PalletScanTimer)
 
 
 		_palletGroup.ExpectedItemNumber = ExpectedItemNumberTextBox.Text
-		StartTheDamnSearches(_palletGroup, _itemRecords2)
+		PreparePalletGroup(_palletGroup, _itemRecords2)
 
 		_palletGroup.PalletReportID = PalletReportIdTextBox.Text
 		' The sync start packet goes out only when a main PLC port is configured. An empty or
@@ -194,7 +194,7 @@ Partial Public Class frmMain
 							   AddressOf ApplyConnectionState), IsConnected)
 			Else
 
-				UpdateShiftLabel()
+				UpdateReaderStatus()
 			End If
 		Catch ex As Exception
 			Log.Write(LogLevel.Error, "ConnectionStatusChanged() - Exception: {0}", ex.Message)

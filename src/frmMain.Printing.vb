@@ -99,7 +99,7 @@ Partial Public Class frmMain
   Private Sub OnPrinterStateChanged(ByVal sender As PrinterControl, ByVal state As PrinterControl.CtrlState)
   End Sub
 
-  Private Sub OnFormLoad2(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnPrintStartClick(ByVal sender As Object, ByVal e As EventArgs)
 
     ' The run is built from the fields as they are at this moment. Surrounding spaces are
     ' trimmed from the copies text.
@@ -127,7 +127,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub OnModeButtonClick(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnPrintPauseClick(ByVal sender As Object, ByVal e As EventArgs)
 
     ' The level is taken as an offset from the blob value. Levels that give neither 0 nor 1 are
     ' ignored.
@@ -144,7 +144,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub OnKeypadToggled(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnPrintCancelClick(ByVal sender As Object, ByVal e As EventArgs)
 
     SetKeypadMode(Holders.ResourceBlob.ReadInt(4220) <> 0)
 
@@ -157,7 +157,7 @@ Partial Public Class frmMain
 
   End Sub
 
-  Private Sub OnQuantityKeypadClosed(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub OnPrintQuantityClick(ByVal sender As Object, ByVal e As EventArgs)
 
     ResetKeyboardButtons()
 

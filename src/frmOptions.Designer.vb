@@ -609,9 +609,9 @@ Partial Class frmOptions
         AddHandler Me._cancelButton.Click, AddressOf Me.BtnCancelClick
         AddHandler Me._sqlTestButton.Click, AddressOf Me.BtnTestClick
         AddHandler Me._setNewPasswordButton.Click, AddressOf Me.BtnChangePasswordClick
-        AddHandler Me._rfidPingButton.Click, AddressOf Me.OnApplyClick
-        AddHandler Me._downActivityTimeoutButton.Click, AddressOf Me.OnDecrementCopiesClick
-        AddHandler Me._upActivityTimeoutButton.Click, AddressOf Me.OnIncrementCopiesClick
+        AddHandler Me._rfidPingButton.Click, AddressOf Me.OnRfidPingClick
+        AddHandler Me._downActivityTimeoutButton.Click, AddressOf Me.OnScanTimeDownClick
+        AddHandler Me._upActivityTimeoutButton.Click, AddressOf Me.OnScanTimeUpClick
         AddHandler Me._ofdButton.Click, AddressOf Me.OnBrowseClick
         AddHandler Me._generalButton.Click, AddressOf Me.OnButtonClick
         AddHandler Me._xPortalButton.Click, AddressOf Me.OnButtonClick

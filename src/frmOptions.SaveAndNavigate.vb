@@ -145,7 +145,7 @@ Partial Public Class frmOptions
         Return New TimeSpan(tsValue.Hours, tsValue.Minutes, Holders.ResourceBlob.ReadInt(9504))
     End Function
 
-    Private Sub OnIncrementCopiesClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnScanTimeUpClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim dNext As Decimal = _scanTimeSpinEdit.Value + Decimal.One
         ' Past the limit the value wraps to MinValue rather than clamping, so repeated clicks
         ' cycle through the range.
@@ -156,7 +156,7 @@ Partial Public Class frmOptions
         End If
     End Sub
 
-    Private Sub OnDecrementCopiesClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnScanTimeDownClick(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim dNext As Decimal = _scanTimeSpinEdit.Value - Decimal.One
         ' Mirrors the increment: stepping below the limit wraps to MaxValue.
         If Decimal.Compare(dNext, _scanTimeSpinEdit.Properties.MinValue) < Holders.ResourceBlob.ReadInt(9512) Then
@@ -166,7 +166,7 @@ Partial Public Class frmOptions
         End If
     End Sub
 
-    Private Sub OnApplyClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub OnRfidPingClick(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The ping runs synchronously. If TestPingHost throws, the next line is skipped and the
         ' button keeps the state set here.
         _rfidPingButton.Enabled = Holders.ResourceBlob.ReadInt(9516) <> 0

@@ -99,7 +99,7 @@ Public Class HostTests
         Dim group As PalletGroup = GetField(_form, "_palletGroup")
         group.TagList.AddRange({"AC0000000000000000000001", "AC0000000000000000000002"})
         group.PalletReportID = "P42"
-        CallMember(_form, "OnLoadStart", Nothing, EventArgs.Empty)
+        CallMember(_form, "OnSendPalletClick", Nothing, EventArgs.Empty)
         Assert.That(PumpUntil(Function() Received("AC0000000000000000000001 P42") AndAlso Received("AC0000000000000000000002 P42")), [Is].True, String.Join(vbLf, _out))
     End Sub
 

@@ -19,7 +19,7 @@ Public Class PortalTests
             Settings("PalletScanTimer") = TimeSpan.FromMinutes(5)
             CallMember(f, "get_ExpectedItemNumberTextBox").Text = "500"
             CallMember(f, "get_txtPortalQuantity").Text = "5"
-            CallMember(f, "OnButtonClearClick", Nothing, EventArgs.Empty)
+            CallMember(f, "OnStartScanClick", Nothing, EventArgs.Empty)
             Dim reader As LLRPControl = GetField(f, "_llrpControl")
             Dim tags As EPCEncoding() = {Tag("500", 1), Tag("500", 2), Tag("500", 1), Tag("501", 1), Foreign, Foreign}
             Dim t As New Threading.Thread(Sub() Array.ForEach(tags, Sub(x) CallMember(f, "OnInventoryTagRead", reader, x)))
