@@ -351,7 +351,7 @@ Partial Public Class LLRPControl
         ''' restart value. The step is then added and the new value returned. The returned ID is
         ''' always the value after the step, never the restart value itself.
         ''' </summary>
-        Public Function NexAvailableAccessSpecId() As UInt32
+        Public Function NextAvailableAccessSpecId() As UInt32
             ' Valid start number
             If (mCurrentAccessSpecId = CUInt(ResourceBlob.GetConstant(12152) And &HFFFFFFFFL)) Then
                 mCurrentAccessSpecId = CUInt(ResourceBlob.GetConstant(12156) And &HFFFFFFFFL)

@@ -71,7 +71,7 @@ Partial Public Class LLRPControl
         End Get
     End Property
 
-    Public ReadOnly Property ModeName As String
+    Public ReadOnly Property ModelName As String
         Get
             ' Code 0 gives an empty string. Unknown codes fall back to their decimal text.
             Select Case mModelNameCode
